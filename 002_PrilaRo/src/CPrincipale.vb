@@ -136,7 +136,7 @@ Public Class CPrincipale
             If versionemax > VersioneProgramma Then
 
                 Dim NomeFile As DatPercorsoFile = SmontaPercorso(FileDaScaricare)
-                My.Computer.Network.DownloadFile("ftp://203.0.113.10/" & NomeFile.NomeFile & ".PK", PercorsoTempUpdate & NomeFile.NomeFile & ".PK", "<FTP_USER>", "<FTP_PASSWORD>", False, 5000, True)
+                My.Computer.Network.DownloadFile(System.Configuration.ConfigurationManager.AppSettings("IndirizzoFTP") & NomeFile.NomeFile & ".PK", PercorsoTempUpdate & NomeFile.NomeFile & ".PK", "<FTP_USER>", "<FTP_PASSWORD>", False, 5000, True)
 
                 'Lo unzippo!
                 Using zipall As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(PercorsoTempUpdate & NomeFile.NomeFile & ".PK") 'percorso nella cartella temp evidentemente così da non sporcare tutto!
@@ -548,7 +548,7 @@ Public Class CPrincipale
             End If
 
             tdes.Key = System.Text.Encoding.UTF8.GetBytes(key)
-            tdes.Mode = Security.Cryptography.CipherMode.ECB
+            tdes.Mode = System.Security.Cryptography.CipherMode.ECB
 
             Dim encrypt As System.Security.Cryptography.ICryptoTransform = tdes.CreateEncryptor
             Dim buffer As Byte() = System.Text.Encoding.UTF8.GetBytes(sIn)
@@ -573,7 +573,7 @@ Public Class CPrincipale
             End If
 
             tdes.Key = System.Text.Encoding.UTF8.GetBytes(key)
-            tdes.Mode = Security.Cryptography.CipherMode.ECB
+            tdes.Mode = System.Security.Cryptography.CipherMode.ECB
 
             Dim buffer() As Byte, sRet As String = ""
             Try

@@ -1,0 +1,6 @@
+''' <summary>
+''' Il pannello delle notifiche nella terza colonna del layout di FMain.
+''' </summary>
+Public Class CNotifiche
+    Inherits UserControl
+End Class
