@@ -1,0 +1,62 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs VETRINA's start code in this process as MMain.Main does, on a thread of its own, with the test
+''' folder as the program folder; the test works on the open program through SuUI.
+''' </summary>
+Public Module Programma
+    Public ReadOnly Cartella As String = Path.GetDirectoryName(GetType(CPrincipale).Assembly.Location) & "/"
+    Public ReadOnly Radice As String = Path.GetFullPath(Cartella & "../../")
+    Private Filo As Threading.Thread
+
+    ''' <summary>A new empty database, made from the schema as the build makes it.</summary>
+    Public Sub NuovoDatabase()
+        Directory.CreateDirectory(Cartella & "Data")
+        File.Delete(Cartella & "Data/data.mdb")
+        Esegui("python3", "-c ""import sqlite3,sys; c=sqlite3.connect(sys.argv[1]); c.executescript(open(sys.argv[2]).read()); c.commit()"" " &
+               Cartella & "Data/data.mdb " & Radice & "002_PrilaRo/src/Data/schema.sql")
+    End Sub
+
+    Public Sub Esegui(programma As String, argomenti As String)
+        Using p As Process = Process.Start(New ProcessStartInfo(programma, argomenti) With {.UseShellExecute = False})
+            p.WaitForExit()
+            If p.ExitCode <> 0 Then Throw New Exception(programma & " " & argomenti & " failed")
+        End Using
+    End Sub
+
+    ''' <summary>Starts MMain.Main and waits until the main window is shown.</summary>
+    Public Sub Avvia()
+        MMain.FM = Nothing
+        Filo = New Threading.Thread(Sub() MMain.Main())
+        Filo.SetApartmentState(Threading.ApartmentState.STA)
+        Filo.Start()
+        Attendi(Function() MMain.FM IsNot Nothing AndAlso MMain.FM.IsHandleCreated AndAlso MMain.FM.Visible, 120)
+    End Sub
+
+    Public Sub Chiudi()
+        If MMain.FM IsNot Nothing Then MMain.FM.BeginInvoke(Sub() MMain.FM.Close())
+        Filo.Join(30000)
+        MMain.FM = Nothing
+    End Sub
+
+    Public Function SuUI(Of T)(f As Func(Of T)) As T
+        Return CType(MMain.FM.Invoke(f), T)
+    End Function
+
+    Public Sub SuUI(a As Action)
+        MMain.FM.Invoke(a)
+    End Sub
+
+    Public Sub Attendi(condizione As Func(Of Boolean), secondi As Integer)
+        Dim fine As Date = Now.AddSeconds(secondi)
+        Do Until condizione()
+            If Now > fine Then Throw New TimeoutException()
+            Threading.Thread.Sleep(100)
+        Loop
+    End Sub
+
+    Public Function Valore(sql As String) As Object
+        Dim dt As DataTable = SuUI(Function() MMain.NT.Tabella(sql))
+        Return If(dt.Rows.Count = 0, Nothing, dt.Rows(0)(0))
+    End Function
+End Module
