@@ -24,13 +24,17 @@ Public Module Programma
         End Using
     End Sub
 
-    ''' <summary>Starts MMain.Main and waits until the main window is shown.</summary>
+    ''' <summary>Starts MMain.Main, as a new process would, and waits until the main window is shown.</summary>
     Public Sub Avvia()
         MMain.FM = Nothing
+        MMain.NT = New CPrincipale
         Filo = New Threading.Thread(Sub() MMain.Main())
         Filo.SetApartmentState(Threading.ApartmentState.STA)
         Filo.Start()
         Attendi(Function() MMain.FM IsNot Nothing AndAlso MMain.FM.IsHandleCreated AndAlso MMain.FM.Visible, 120)
+        ' The form shows itself early in its Load, then lays out one strip per category.
+        Attendi(Function() SuUI(Function() MMain.FM.ElencoStriscie.Count = MMain.NT.Tabella("SELECT * FROM categorie").Rows.Count AndAlso
+                                              MMain.FM.ElencoStriscie.All(Function(s) s.Visible)), 60)
     End Sub
 
     Public Sub Chiudi()

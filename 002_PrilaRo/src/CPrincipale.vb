@@ -114,6 +114,7 @@ Public Class CPrincipale
             Dim sr = New IO.StreamReader(responseFiles.GetResponseStream())
 
             Dim ListaFile As List(Of Object) = JsonConvert.DeserializeObject(Of List(Of Object))(sr.ReadToEnd())
+            responseFiles.Close()
             If ListaFile.Count = 0 Then : Exit Sub : End If 'troppo facile così!
 
             'OK, eseguo il download del file crendo il nome file sulla base della macchina logica!
@@ -207,6 +208,7 @@ Public Class CPrincipale
             Dim response As HttpWebResponse = request.GetResponse()
             Dim sr = New IO.StreamReader(response.GetResponseStream())
             Dim Risposta As Newtonsoft.Json.Linq.JObject = JsonConvert.DeserializeObject(Of Newtonsoft.Json.Linq.JObject)(sr.ReadToEnd())
+            response.Close()
 
         Catch ex As Exception
             Return False
@@ -256,6 +258,7 @@ Public Class CPrincipale
             Dim response As HttpWebResponse = request.GetResponse()
             Dim sr = New IO.StreamReader(response.GetResponseStream())
             Dim Risposta As Newtonsoft.Json.Linq.JObject = JsonConvert.DeserializeObject(Of Newtonsoft.Json.Linq.JObject)(sr.ReadToEnd())
+            response.Close()
 
             If CBool(Risposta("error")) Then
                 errore.CodiceErrore = Risposta("error_code").ToString()

@@ -1,0 +1,48 @@
+Imports Newtonsoft.Json.Linq
+
+Public Class SincronizzazioneTests
+    <Fact>
+    Public Sub SyncInsertsThenUpdatesAndDeletes()
+        Using s As New Server
+            NuovoDatabase()
+            Avvia()
+            Try
+                Assert.Equal(2L, Valore("SELECT COUNT(*) FROM categorie"))
+                Assert.Equal(3L, Valore("SELECT COUNT(*) FROM documenti"))
+                Assert.Equal(8L, Valore("SELECT COUNT(*) FROM pagine"))
+                Assert.IsType(Of Byte())(Valore("SELECT immagine FROM categorie WHERE idserver=1"))
+                Assert.IsType(Of Byte())(Valore("SELECT filethumb FROM documenti WHERE idserver=201"))
+                Assert.False(MMain.NT.BloccoProgramma)
+                Assert.Equal(2, SuUI(Function() MMain.FM.ElencoStriscie.Count))
+
+                File.WriteAllText(MMain.NT.PercorsoCataloghi & "102.pdf", "x")
+                File.WriteAllText(MMain.NT.PercorsoCataloghi & "201.pdf", "x")
+                s.Catalogo(Sub(c)
+                               Dim documenti As JArray = c("categorie")(0)("documenti")
+                               documenti(0)("nome") = "Cucine Moderne 2027"
+                               documenti(0)("tid") = 20271201120000
+                               documenti(1)("file_tid") = 20271201120000
+                               documenti(1)("pages") = New JArray("una", "due", "tre")
+                               Dim nuovo As JObject = documenti(0).DeepClone()
+                               nuovo("id") = 103
+                               documenti.Add(nuovo)
+                               c("categorie")(1)("documenti") = New JArray()
+                           End Sub)
+                Assert.True(SuUI(Function() MMain.NT.ScaricaDati(Nothing, MMain.Errore)))
+
+                Assert.Equal("Cucine Moderne 2027", Valore("SELECT nome FROM documenti WHERE idserver=101"))
+                Assert.Equal(3L, Valore("SELECT COUNT(*) FROM pagine WHERE idserver=102"))
+                Assert.Equal("tre", Valore("SELECT testi FROM pagine WHERE idserver=102 AND npagina=3"))
+                Assert.False(File.Exists(MMain.NT.PercorsoCataloghi & "102.pdf"))
+                Assert.Equal(1L, Valore("SELECT COUNT(*) FROM documenti WHERE idserver=103"))
+                Assert.Equal(0L, Valore("SELECT COUNT(*) FROM documenti WHERE idserver=201"))
+                Assert.Equal(0L, Valore("SELECT COUNT(*) FROM pagine WHERE idserver=201"))
+                Assert.False(File.Exists(MMain.NT.PercorsoCataloghi & "201.pdf"))
+                Assert.Contains("Apro il programma", File.ReadAllText(s.Dati & "eventi.jsonl"))
+                Assert.Equal(0L, Valore("SELECT COUNT(*) FROM eventi"))
+            Finally
+                Chiudi()
+            End Try
+        End Using
+    End Sub
+End Class
