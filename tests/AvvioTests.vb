@@ -9,6 +9,7 @@ Public Class AvvioTests
             Assert.DoesNotContain(MMain.NT.IDAnonimo, param)
             Assert.Equal(6, MMain.NT.IDAnonimo.Length)
             Assert.Equal("Apro il programma", Valore("SELECT descrizione FROM eventi"))
+            Assert.True(MMain.NT.BloccoProgramma)
         Finally
             Chiudi()
         End Try

@@ -63,4 +63,10 @@ Public Module Programma
         Dim dt As DataTable = SuUI(Function() MMain.NT.Tabella(sql))
         Return If(dt.Rows.Count = 0, Nothing, dt.Rows(0)(0))
     End Function
+
+    ''' <summary>Calls one of the program's own event handlers on the UI thread, as its event would.</summary>
+    Public Sub Gestore(oggetto As Object, nome As String, ParamArray argomenti() As Object)
+        Dim m As Reflection.MethodInfo = oggetto.GetType().GetMethod(nome, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
+        SuUI(Sub() m.Invoke(oggetto, argomenti))
+    End Sub
 End Module

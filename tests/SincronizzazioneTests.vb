@@ -45,4 +45,34 @@ Public Class SincronizzazioneTests
             End Try
         End Using
     End Sub
+
+    <Fact>
+    Public Sub DownloadedOnlyShowsDownloadedTilesAndTheXDeletesThePdf()
+        Using s As New Server
+            File.WriteAllText(s.Dati & "notifiche.json", "[]")
+            NuovoDatabase()
+            Avvia()
+            Try
+                File.Copy(s.Dati & "cucine-moderne.pdf", MMain.NT.PercorsoCataloghi & "101.pdf", True)
+                SuUI(Sub() MMain.FM.CaricaDati())
+                Gestore(MMain.FM, "NavButton13_ElementClick", Nothing, Nothing)
+                Dim striscia As CStriscia = MMain.FM.ElencoStriscie(0)
+                Dim tessera As CCatalogo = striscia.ElencoCatalogi(0)
+                Assert.Equal({101.0F}, striscia.Cataloghi.Select(Function(c) DirectCast(c(0), CCatalogo).IdServer))
+                Assert.Empty(MMain.FM.ElencoStriscie(1).Cataloghi)
+                Assert.True(tessera.BottoneX)
+                Assert.False(striscia.ElencoCatalogi(1).Visible)
+
+                Gestore(striscia, "BottoneX_Click", tessera.Pulsante, EventArgs.Empty)
+                Assert.False(File.Exists(MMain.NT.PercorsoCataloghi & "101.pdf"))
+                Assert.Empty(striscia.Cataloghi)
+
+                Gestore(MMain.FM, "NavButton14_ElementClick", Nothing, Nothing)
+                Assert.Equal(2, striscia.Cataloghi.Count)
+                Assert.True(tessera.DaScaricare)
+            Finally
+                Chiudi()
+            End Try
+        End Using
+    End Sub
 End Class

@@ -38,6 +38,6 @@ Public Class CInviaMail
 
         Dim Bozza As String = NT.PercorsoTemp & "mail_" & Guid.NewGuid.ToString("N") & ".eml"
         IO.File.WriteAllText(Bozza, sb.ToString)
-        Process.Start(Bozza)
+        NT.Apri(Bozza)
     End Sub
 End Class

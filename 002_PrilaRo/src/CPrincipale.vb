@@ -513,6 +513,18 @@ Public Class CPrincipale
         Return True
     End Function
 
+    ''' <summary>
+    ''' Apre un indirizzo o un file con il programma del desktop (browser, posta, telefono). Mono non lo
+    ''' passa da sé al programma del desktop: su Linux lo si chiede a xdg-open.
+    ''' </summary>
+    Public Sub Apri(Destinazione As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start(New ProcessStartInfo("xdg-open", """" & Destinazione & """") With {.UseShellExecute = False})
+        Else
+            Process.Start(Destinazione)
+        End If
+    End Sub
+
     Public Function TR(Chiave As String) As String
         If Traduzioni.ContainsKey(Chiave) Then
             Return Traduzioni(Chiave)

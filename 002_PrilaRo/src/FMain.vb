@@ -383,7 +383,7 @@ Public Class FMain
                     ' Only the page's linkimmagine from the table is shared, not the local image.
                     ' A page with no row in pagine does nothing.
                     Dim target As String = "https://www.facebook.com/sharer/sharer.php?u=" & dt.Rows(0)("linkimmagine")
-                    Process.Start(target)
+                    NT.Apri(target)
                 End If
             Case "MAIL"
 
@@ -420,7 +420,7 @@ Public Class FMain
                 dt = NT.Tabella("SELECT linkimmagine FROM pagine WHERE idserver=" & _IdCatalogoAttuale & " AND npagina=" & PdfViewer1.CurrentPageNumber)
                 If dt.Rows.Count > 0 Then
                     Dim target As String = "https://twitter.com/home?status=" & dt.Rows(0)("linkimmagine")
-                    Process.Start(target)
+                    NT.Apri(target)
                 End If
             Case "STAMPA"
                 Dim psts As New DevExpress.Pdf.PdfPrinterSettings
@@ -851,7 +851,7 @@ Public Class FMain
     End Sub
 
     Private Sub NavButton17_ElementClick(sender As Object, e As NavElementEventArgs) Handles NavButton17.ElementClick
-        Process.Start(NT.LinkDitta)
+        NT.Apri(NT.LinkDitta)
     End Sub
 
     Private Sub NavButton18_ElementClick(sender As Object, e As NavElementEventArgs) Handles NavButton18.ElementClick
@@ -1115,7 +1115,7 @@ Public Class FMain
         Try
             ' The tel: link is opened through the shell. If no handler is registered, the error is
             ' ignored.
-            Process.Start("tel:" & NumTel)
+            NT.Apri("tel:" & NumTel)
         Catch ex As Exception
 
         End Try
