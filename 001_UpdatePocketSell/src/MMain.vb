@@ -20,7 +20,7 @@ Module MMain
         Dim LenS As Integer = Len(NomeFile)
         For I = LenS To 1 Step -1
             AppoS = Mid$(NomeFile, I, 1)
-            If AppoS = "\" Then
+            If AppoS = "\" Or AppoS = "/" Then
                 Exit For
             End If
         Next I
@@ -69,7 +69,7 @@ Module MMain
             For Each FileOL As String In FTXT
                 Dim PercorsoFile As DatPercorsoFile = SmontaPercorso(FileOL)
                 If UCase(PercorsoFile.NomeFileCompleto) = "UPOK.EXE" Then Continue For
-                If IO.File.Exists(PercorsoTEMPUPDATE & PercorsoFile.NomeFile & ".OL1") Then
+                If IO.File.Exists(PercorsoTEMPUPDATE & PercorsoFile.NomeFile & ".ol1") Then
                     DES = PercorsoFile.NomeFile
                     Exit For
                 End If
@@ -77,13 +77,13 @@ Module MMain
 
             If DES <> "" Then
 
-                For Each PROC As Process In Process.GetProcesses()
+                For Each PROC As Process In Process.GetProcessesByName(DES)
                     If UCase(PROC.ProcessName) = UCase(DES) Then
                         PROC.Kill()
                     End If
                 Next
                 System.Threading.Thread.Sleep(3000)
-                For Each PROC As Process In Process.GetProcesses()
+                For Each PROC As Process In Process.GetProcessesByName(DES)
                     If UCase(PROC.ProcessName) = UCase(DES) Then
                         PROC.Kill()
                     End If
@@ -106,7 +106,7 @@ Module MMain
 
             If DES <> "" Then
                 If IO.File.Exists(PercorsoTEMPUPDATE & DES & ".ol1") And IO.File.Exists(PercorsoTEMPUPDATE & "manifest.txt") Then
-                    If IO.File.Exists(PercorsoProgramma & "DESCUPDATE.txt") Then IO.File.Delete(PercorsoProgramma & "DESCUPDATE.txt")
+                    If IO.File.Exists(PercorsoProgramma & "DESCUPDATE.TXT") Then IO.File.Delete(PercorsoProgramma & "DESCUPDATE.TXT")
                     Dim myJsonString As String = File.ReadAllText(PercorsoTEMPUPDATE & "manifest.txt")
                     Dim myJObject As Dictionary(Of String, Object) = JsonConvert.DeserializeObject(Of Dictionary(Of String, Object))(myJsonString)
                     For Each x As Newtonsoft.Json.Linq.JObject In myJObject.Item("PACK")
@@ -143,7 +143,7 @@ Module MMain
                     End If
                 End If
                 If IO.File.Exists(PercorsoProgramma & DES & ".exe") Then
-                    Shell(PercorsoProgramma & DES & ".exe", AppWinStyle.NormalFocus)
+                    Shell(Replace(PercorsoProgramma & DES & ".exe", "\", IO.Path.DirectorySeparatorChar), AppWinStyle.NormalFocus)
                 End If
 
             End If

@@ -149,7 +149,7 @@ Public Class CPrincipale
 
                 'OK, controlliamo se c'è l'aggiornamento per UPOK
                 If IO.File.Exists(PercorsoTempUpdate & "upok.ol1") Then
-                    IO.File.Copy(PercorsoTempUpdate & "upok.ol1", PercorsoProgramma & "upok.exe")
+                    IO.File.Copy(PercorsoTempUpdate & "upok.ol1", PercorsoProgramma & "UPOK.exe", True)
                     IO.File.Delete(PercorsoTempUpdate & "upok.ol1")
 
                     Dim trovato As Boolean = False
@@ -627,7 +627,7 @@ Public Class CPrincipale
 
         For i = terminator To 1 Step -1
             MidChar = Mid(NomeFile, i, 1)
-            If MidChar = "\" Then
+            If MidChar = "\" Or MidChar = "/" Then
                 Exit For
             End If
         Next
@@ -874,7 +874,7 @@ Public Class CPrincipale
 
         Dim OL2Files() As String = IO.Directory.GetFiles(PercorsoTempUpdate, "*.ol2")
 
-        If System.IO.File.Exists(PercorsoTempUpdate & LCase(NomeProgramma) & ".ol1") Or OL2Files.Count > 0 Then
+        If System.IO.File.Exists(PercorsoTempUpdate & NomeProgramma & ".ol1") Or OL2Files.Count > 0 Then
 
 
             If System.IO.File.Exists(PercorsoProgramma & "UPOK.exe") And DebugMode = False Then
@@ -883,7 +883,7 @@ Public Class CPrincipale
 
                 End If
 
-                Shell(PercorsoProgramma & "UPOK.exe", vbNormalFocus)
+                Shell(Replace(PercorsoProgramma & "UPOK.exe", "\", IO.Path.DirectorySeparatorChar), vbNormalFocus)
                 End
             End If
 

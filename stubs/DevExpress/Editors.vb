@@ -166,6 +166,7 @@ Namespace DevExpress.XtraSplashScreen
             If _form Is Nothing Then Return
             _form.SetDescription(description)
             _form.Refresh()
+            Application.DoEvents()
         End Sub
     End Class
 End Namespace
