@@ -28,7 +28,14 @@ Public Module Programma
     Public Sub Avvia()
         MMain.FM = Nothing
         MMain.NT = New CPrincipale
-        Filo = New Threading.Thread(Sub() MMain.Main())
+        Filo = New Threading.Thread(Sub()
+                                        ' Mono's WindowsFormsSynchronizationContext posts (WebClient's async completions) through one
+                                        ' static control, made on the first UI thread: each start makes it anew on its own thread.
+                                        Dim c As New Control, h As IntPtr = c.Handle
+                                        GetType(Control).Assembly.GetType("System.Windows.Forms.WindowsFormsSynchronizationContext").
+                                            GetField("invoke_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, c)
+                                        MMain.Main()
+                                    End Sub)
         Filo.SetApartmentState(Threading.ApartmentState.STA)
         Filo.Start()
         Attendi(Function() MMain.FM IsNot Nothing AndAlso MMain.FM.IsHandleCreated AndAlso MMain.FM.Visible, 120)

@@ -564,7 +564,7 @@ Public Class FMain
         If FlyoutPanel1.IsPopupOpen = False Then
             FlyoutPanel1.OwnerControl = TableLayoutPanel3
             FlyoutPanel1.Width = 250
-            FlyoutPanel1.Height = FlyoutPanel1.Height - 100
+            FlyoutPanel1.Height = TableLayoutPanel3.Height - 100
             FlyoutPanel1.Options.AnchorType = Win.PopupToolWindowAnchor.Bottom
             FlyoutPanel1.Options.CloseOnHidingOwner = True
             FlyoutPanel1.LookAndFeel.SkinName = "Sharp Plus"

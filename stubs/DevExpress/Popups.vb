@@ -1,5 +1,6 @@
-' Stand-in for the control suite: the flyout panel, the alert window, the taskbar assistant, the adorner
-' manager and the vertical grid.
+' Stand-in for the control suite: the flyout panel (shown on its owner's form, placed on the owner's
+' bounds as its anchor says), the alert window (a small window at the bottom right of the screen that
+' closes by itself), the taskbar assistant, the adorner manager and the vertical grid.
 
 Imports DevExpress.StandIn
 
@@ -24,17 +25,45 @@ Namespace DevExpress.Utils
 
     Public Class FlyoutPanel
         Inherits InitPanel
+        Private ReadOnly Agganciati As New List(Of Control)
         Public Property OwnerControl As Control
         Public ReadOnly Property Options As New FlyoutPanelOptions
         Public ReadOnly Property LookAndFeel As New LookAndFeel.LookAndFeelSettings
         Public ReadOnly Property IsPopupOpen As Boolean
+
+        ''' <summary>Moves the panel onto the owner's form, on top, placed on the owner's bounds as the anchor says.</summary>
         Public Sub ShowPopup()
+            Dim f As Form = OwnerControl.FindForm()
+            If Parent IsNot f Then f.Controls.Add(Me)
+            Dim r As Rectangle = f.RectangleToClient(OwnerControl.RectangleToScreen(OwnerControl.ClientRectangle))
+            Dim x As Integer = r.X + (r.Width - Width) \ 2, y As Integer = r.Y + (r.Height - Height) \ 2
+            Select Case Options.AnchorType
+                Case Win.PopupToolWindowAnchor.TopLeft : x = r.X : y = r.Y
+                Case Win.PopupToolWindowAnchor.TopRight : x = r.Right - Width : y = r.Y
+                Case Win.PopupToolWindowAnchor.Top : y = r.Y
+                Case Win.PopupToolWindowAnchor.Bottom : y = r.Bottom - Height
+                Case Win.PopupToolWindowAnchor.Left : x = r.X
+                Case Win.PopupToolWindowAnchor.Right : x = r.Right - Width
+                Case Win.PopupToolWindowAnchor.Manual : x = Left : y = Top
+            End Select
+            Location = New Point(x, y)
             _IsPopupOpen = True
             Visible = True
+            BringToFront()
+            ' The owner is hidden also when a container of its is: each of them is watched.
+            Dim c As Control = OwnerControl
+            Do Until c Is Nothing OrElse Agganciati.Contains(c)
+                AddHandler c.VisibleChanged, AddressOf OwnerVisibleChanged
+                Agganciati.Add(c)
+                c = c.Parent
+            Loop
         End Sub
         Public Sub HidePopup()
             _IsPopupOpen = False
             Visible = False
+        End Sub
+        Private Sub OwnerVisibleChanged(sender As Object, e As EventArgs)
+            If Options.CloseOnHidingOwner AndAlso IsPopupOpen AndAlso Not OwnerControl.Visible Then HidePopup()
         End Sub
     End Class
 
@@ -93,7 +122,23 @@ Namespace DevExpress.XtraBars.Alerter
         Public Sub New(container As IContainer)
             MyBase.New(container)
         End Sub
+        ''' <summary>Shows caption and text at the bottom right of the owner's screen area for AutoFormDelay ms.</summary>
         Public Sub Show(owner As Form, caption As String, text As String)
+            Dim a As New Form With {.FormBorderStyle = FormBorderStyle.None, .ShowInTaskbar = False, .TopMost = True,
+                                    .StartPosition = FormStartPosition.Manual, .Size = New Size(320, 100),
+                                    .BackColor = Color.FromArgb(45, 45, 48), .ForeColor = Color.White, .Padding = New Padding(10)}
+            Dim area As Rectangle = Screen.FromControl(owner).WorkingArea
+            a.Location = New Point(area.Right - a.Width - 10, area.Bottom - a.Height - 10)
+            a.Controls.Add(New Label With {.Text = text, .Dock = DockStyle.Fill, .Font = If(AppearanceText.Font, a.Font)})
+            a.Controls.Add(New Label With {.Text = caption, .Dock = DockStyle.Top, .Height = 28, .Font = If(AppearanceCaption.Font, a.Font)})
+            Dim t As New System.Windows.Forms.Timer With {.Interval = AutoFormDelay}
+            AddHandler t.Tick, Sub()
+                                   t.Dispose()
+                                   a.Close()
+                               End Sub
+            AddHandler a.FormClosing, Sub(s, e) RaiseEvent FormClosing(Me, New AlertFormClosingEventArgs(e.CloseReason))
+            t.Start()
+            a.Show(owner)
         End Sub
     End Class
 End Namespace
