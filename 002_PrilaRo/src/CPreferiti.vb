@@ -50,7 +50,7 @@ Public Class CPreferiti
             Dim x2, y2 As Integer
             w = 0
             h = 0
-            If img.Width > img.Height Then
+            If myornatio < test Then
                 'VERTICALE
                 h = info.HitField.Bounds.Height - 30
                 ' Example: for a 260 by 200 field and a 400 by 300 image, the ratio is 1.33, so h

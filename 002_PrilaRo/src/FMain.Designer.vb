@@ -247,7 +247,7 @@ Partial Class FMain
         '
         Me.TableLayoutPanel2.ColumnCount = 1
         Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TableLayoutPanel2.Controls.Add(Me.PdfViewer1, 1, 1)
+        Me.TableLayoutPanel2.Controls.Add(Me.PdfViewer1, 0, 1)
         Me.TableLayoutPanel2.Controls.Add(Me.TileNavPane1, 0, 0)
         Me.TableLayoutPanel2.Controls.Add(Me.TileNavPane2, 0, 2)
         Me.TableLayoutPanel2.Dock = System.Windows.Forms.DockStyle.Fill
