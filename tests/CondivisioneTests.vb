@@ -1,0 +1,91 @@
+Imports DevExpress.XtraBars
+
+Public Class CondivisioneTests
+    Private Shared ReadOnly Registro As String = Path.GetTempFileName()
+
+    Shared Sub New()
+        Environment.SetEnvironmentVariable("XDG_OPEN_LOG", Registro)
+        Environment.SetEnvironmentVariable("PATH", Radice & "stubs/bin:" & Environment.GetEnvironmentVariable("PATH"))
+    End Sub
+
+    ''' <summary>Starts on the sample with its first catalogue downloaded and open at page 2.</summary>
+    Private Sub ApriCatalogo(s As Server)
+        File.WriteAllText(s.Dati & "notifiche.json", "[]")
+        NuovoDatabase()
+        Avvia()
+        File.Copy(s.Dati & "cucine-moderne.pdf", MMain.NT.PercorsoCataloghi & "101.pdf", True)
+        SuUI(Sub() MMain.FM.IdCatalogoAttuale = 101)
+        SuUI(Sub() MMain.FM.PdfViewer1.CurrentPageNumber = 2)
+    End Sub
+
+    Private Sub Premi(verbo As String)
+        MMain.FM.BeginInvoke(Sub() MMain.FM.PremoBottonePOP(Nothing, New ItemClickEventArgs(New BarButtonItem With {.Tag = {verbo}})))
+    End Sub
+
+    ''' <summary>What the mail program was last handed: the draft's headers and its base64 parts, decoded.</summary>
+    Private Function UltimaMail(ByRef parti As List(Of Byte())) As String
+        Attendi(Function() File.ReadAllText(Registro).Trim() <> "", 20)
+        Dim testo As String = File.ReadAllText(File.ReadAllLines(Registro).Last().Trim(""""c))
+        File.WriteAllText(Registro, "")
+        Dim blocchi() As String = testo.Split({"--" & testo.Split(""""c)(1)}, StringSplitOptions.None)
+        parti = blocchi.Skip(1).Take(blocchi.Length - 2).Select(Function(b) Convert.FromBase64String(b.Substring(b.IndexOf(vbCrLf & vbCrLf)))).ToList()
+        Return testo
+    End Function
+
+    <Fact>
+    Public Sub MailOfAPageAndMailToTheFirm()
+        Using s As New Server
+            ApriCatalogo(s)
+            Try
+                Dim parti As List(Of Byte()) = Nothing
+                Premi("MAIL")
+                Dim mail As String = UltimaMail(parti)
+                Assert.Contains("X-Unsent: 1", mail)
+                Assert.Contains("To: " & vbCrLf, mail)
+                Dim oggetto As String = Text.Encoding.UTF8.GetString(Convert.FromBase64String(mail.Split({"?B?"}, StringSplitOptions.None)(1).Split("?"c)(0)))
+                Assert.Equal(MMain.NT.TR("CONDIVISODAOG").Replace("*P*", "Vetrina Cataloghi"), oggetto)
+                Dim corpo As String = Text.Encoding.UTF8.GetString(parti(0))
+                Assert.Contains("Vetrina Cataloghi", corpo)
+                Assert.Contains("www.vetrina.example/pdfapp", corpo)
+                Assert.Contains("http://pdfapp.example/files/cucine-moderne.pdf", corpo)
+                Assert.DoesNotContain("*", corpo)
+                Assert.Contains("filename=""Cucine_Moderne_2026_PG2.jpg""", mail)
+                Using img As Image = Image.FromStream(New MemoryStream(parti(1)))
+                    Assert.Equal(1024, Math.Max(img.Width, img.Height))
+                End Using
+
+                Gestore(MMain.FM, "NavButton18_ElementClick", Nothing, Nothing)
+                Assert.Contains("To: info@vetrina.example" & vbCrLf, UltimaMail(parti))
+            Finally
+                Chiudi()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SaveImageCopiesThePageWhereTheDialogSays()
+        Using s As New Server
+            ApriCatalogo(s)
+            Try
+                Dim destinazione As String = Path.GetTempPath() & Guid.NewGuid.ToString("N") & ".jpg"
+                For Each conferma As Boolean In {False, True}
+                    Premi("IMMAGINE")
+                    Attendi(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.Text = MMain.NT.TR("SAVEIM")), 20)
+                    Dim dialogo As Form = Application.OpenForms.Cast(Of Form).First(Function(f) f.Text = MMain.NT.TR("SAVEIM"))
+                    dialogo.Invoke(Sub()
+                                       dialogo.Controls.OfType(Of ComboBox).First(Function(c) c.Text.EndsWith(".jpg")).Text = destinazione
+                                       dialogo.Controls.OfType(Of Button).First(Function(b) b.Text = If(conferma, "Save", "Cancel")).PerformClick()
+                                   End Sub)
+                    SuUI(Sub() Return)
+                    Assert.Equal(conferma, File.Exists(destinazione))
+                Next
+                Using img As Image = Image.FromFile(destinazione)
+                    Assert.Equal(1024, Math.Max(img.Width, img.Height))
+                End Using
+                File.Delete(destinazione)
+            Finally
+                Chiudi()
+            End Try
+        End Using
+    End Sub
+End Class
