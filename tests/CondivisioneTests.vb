@@ -18,8 +18,10 @@ Public Class CondivisioneTests
         SuUI(Sub() MMain.FM.PdfViewer1.CurrentPageNumber = 2)
     End Sub
 
-    Private Sub Premi(verbo As String)
-        MMain.FM.BeginInvoke(Sub() MMain.FM.PremoBottonePOP(Nothing, New ItemClickEventArgs(New BarButtonItem With {.Tag = {verbo}})))
+    ''' <summary>Clicks a share menu item; one that opens a dialog is clicked without waiting for it.</summary>
+    Private Sub Premi(verbo As String, Optional attendi As Boolean = True)
+        Dim clic As Action = Sub() MMain.FM.PremoBottonePOP(Nothing, New ItemClickEventArgs(New BarButtonItem With {.Tag = {verbo}}))
+        If attendi Then SuUI(clic) Else MMain.FM.BeginInvoke(clic)
     End Sub
 
     ''' <summary>What the mail program was last handed: the draft's headers and its base64 parts, decoded.</summary>
@@ -69,15 +71,16 @@ Public Class CondivisioneTests
             Try
                 Dim destinazione As String = Path.GetTempPath() & Guid.NewGuid.ToString("N") & ".jpg"
                 For Each conferma As Boolean In {False, True}
-                    Premi("IMMAGINE")
+                    Premi("IMMAGINE", False)
                     Attendi(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.Text = MMain.NT.TR("SAVEIM")), 20)
                     Dim dialogo As Form = Application.OpenForms.Cast(Of Form).First(Function(f) f.Text = MMain.NT.TR("SAVEIM"))
                     dialogo.Invoke(Sub()
                                        dialogo.Controls.OfType(Of ComboBox).First(Function(c) c.Text.EndsWith(".jpg")).Text = destinazione
                                        dialogo.Controls.OfType(Of Button).First(Function(b) b.Text = If(conferma, "Save", "Cancel")).PerformClick()
                                    End Sub)
+                    Attendi(Function() Not dialogo.Visible, 10)
                     SuUI(Sub() Return)
-                    Assert.Equal(conferma, File.Exists(destinazione))
+                    If conferma Then Attendi(Function() File.Exists(destinazione), 10) Else Assert.False(File.Exists(destinazione))
                 Next
                 Using img As Image = Image.FromFile(destinazione)
                     Assert.Equal(1024, Math.Max(img.Width, img.Height))
