@@ -1,0 +1,108 @@
+Imports System.Reflection
+
+''' <summary>Jobs 4 and 5: download a catalogue from a tile, extract its pages, open it in the viewer.</summary>
+Public Class CatalogoTests
+    Private Const Privato As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    Private Shared Function Tessera(id As Integer) As CCatalogo
+        Return SuUI(Function() MMain.FM.ElencoStriscie.SelectMany(Function(s) s.ElencoCatalogi).First(Function(c) c.IdServer = id))
+    End Function
+
+    ''' <summary>Runs one of FMain's button handlers, as a click does, and reads the viewer's zoom.</summary>
+    Private Shared Function Premi(bottone As String) As Single
+        Return SuUI(Function()
+                        GetType(FMain).GetMethod(bottone & "_ElementClick", Privato).Invoke(MMain.FM, {Nothing, Nothing})
+                        Return MMain.FM.PdfViewer1.ZoomFactor
+                    End Function)
+    End Function
+
+    Private Shared Sub Prova(test As Action)
+        Using s As New Server
+            File.WriteAllText(s.Dati & "notifiche.json", "[]")
+            NuovoDatabase()
+            Avvia()
+            ' Mono's WindowsFormsSynchronizationContext posts the WebClient completions to one control made
+            ' on the first UI thread of the process: after an in-process restart it must be this one's.
+            SuUI(Sub()
+                     Dim c As New Control
+                     c.CreateControl()
+                     GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, c)
+                 End Sub)
+            Try
+                test()
+            Finally
+                Chiudi()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DownloadExtractsThePagesAndOpensTheCatalogue()
+        Prova(Sub()
+                  Dim ct As CCatalogo = Tessera(101)
+                  SuUI(Sub()
+                           MMain.NT.EseguiSQL("DELETE FROM pagine WHERE idserver=101", MMain.Errore)
+                           MMain.NT.EseguiSQL("UPDATE documenti SET badge=1 WHERE idserver=101", MMain.Errore)
+                           ct.Badge = True
+                           ct.ProcediAScarico()
+                       End Sub)
+                  Attendi(Function() SuUI(Function() MMain.FM.IdCatalogoAttuale) = 101 AndAlso Valore("SELECT COUNT(*) FROM pagine WHERE idserver=101") = 3, 60)
+                  Assert.Equal("Cucina Linea Parete attrezzata da 360 cm Elettrodomestici da incasso", Valore("SELECT testi FROM pagine WHERE idserver=101 AND npagina=3"))
+                  Assert.Equal(3, SuUI(Function() MMain.FM.PdfViewer1.PageCount))
+                  Assert.Equal("| Cucine Moderne 2026", SuUI(Function() MMain.FM.NavButton12.Caption))
+                  Assert.False(SuUI(Function() ct.Badge))
+                  Assert.Equal(0L, Valore("SELECT badge FROM documenti WHERE idserver=101"))
+                  Assert.Equal(1L, Valore("SELECT COUNT(*) FROM eventi WHERE descrizione='Apro catalogo Cucine Moderne 2026(Rev. 1)' AND idcatalogo=101"))
+
+                  Dim adatta As Single = Premi("NavButton22")
+                  Assert.Equal(adatta + 5, Premi("NavButton21"), 3)
+                  Assert.Equal(adatta, Premi("NavButton20"), 3)
+                  Premi("NavButton2")
+                  Assert.Equal(0, SuUI(Function() MMain.FM.PdfViewer1.PageCount))
+                  Assert.True(SuUI(Function() MMain.FM.XtraTabControl1.SelectedTabPage Is MMain.FM.XtraTabPage1 AndAlso MMain.FM.IdCatalogoAttuale = 0))
+
+                  ' The page list and the PDF come in at once: pages listed after the extraction have no
+                  ' image yet, and the next click on the tile extracts them before it opens the catalogue.
+                  SuUI(Sub() GetType(CCatalogo).GetMethod("PictureBox1_Click", Privato).Invoke(ct, {Nothing, Nothing}))
+                  Attendi(Function() SuUI(Function() MMain.FM.IdCatalogoAttuale) = 101, 60)
+                  Assert.Equal(3L, Valore("SELECT COUNT(*) FROM pagine WHERE idserver=101 AND immagine IS NOT NULL AND immaginepr IS NOT NULL"))
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AtMostTwoDownloadsRunAndTheThirdWaits()
+        Prova(Sub()
+                  Dim tessere() As CCatalogo = {Tessera(101), Tessera(102), Tessera(201)}
+                  Dim stato As String = SuUI(Function()
+                                                 For Each t As CCatalogo In tessere
+                                                     t.ProcediAScarico()
+                                                 Next
+                                                 Dim etichetta As Object = GetType(CCatalogo).GetProperty("LabelComponent2", Privato).GetValue(tessere(2))
+                                                 Return String.Join(",", MMain.FM.InScarico.Count, MMain.FM.DaScaricare.IndexOf(tessere(2)), etichetta.Text)
+                                             End Function)
+                  Assert.Equal("2,0," & MMain.NT.TR("ONWAIT"), stato)
+                  Attendi(Function() SuUI(Function() MMain.FM.InScarico.Count + MMain.FM.DaScaricare.Count) = 0 AndAlso
+                                     Valore("SELECT COUNT(*) FROM pagine WHERE immagine IS NULL OR immaginepr IS NULL") = 0, 60)
+                  Assert.Equal(8L, Valore("SELECT COUNT(*) FROM pagine"))
+                  Assert.All(tessere, Sub(t) Assert.True(File.Exists(MMain.NT.PercorsoCataloghi & t.IdServer & ".pdf")))
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AnUnreadablePdfIsRemovedWithBreakcat()
+        Prova(Sub()
+                  Dim pdf As String = MMain.NT.PercorsoCataloghi & "101.pdf"
+                  File.WriteAllText(pdf, "non un pdf")
+                  MMain.FM.BeginInvoke(Sub() MMain.FM.IdCatalogoAttuale = 101)
+                  Dim messaggio As Form = Nothing
+                  Attendi(Function()
+                              messaggio = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name.Contains("MessageBox"))
+                              Return messaggio IsNot Nothing
+                          End Function, 30)
+                  Assert.Equal(MMain.NT.TR("BREAKCAT"), messaggio.GetType().GetField("msgbox_text", Privato).GetValue(messaggio))
+                  messaggio.BeginInvoke(Sub() messaggio.Close())
+                  Assert.False(File.Exists(pdf))
+                  Assert.Equal(0, SuUI(Function() MMain.FM.IdCatalogoAttuale))
+              End Sub)
+    End Sub
+End Class
