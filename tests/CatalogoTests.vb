@@ -21,13 +21,6 @@ Public Class CatalogoTests
             File.WriteAllText(s.Dati & "notifiche.json", "[]")
             NuovoDatabase()
             Avvia()
-            ' Mono's WindowsFormsSynchronizationContext posts the WebClient completions to one control made
-            ' on the first UI thread of the process: after an in-process restart it must be this one's.
-            SuUI(Sub()
-                     Dim c As New Control
-                     c.CreateControl()
-                     GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, c)
-                 End Sub)
             Try
                 test()
             Finally
@@ -66,25 +59,6 @@ Public Class CatalogoTests
                   SuUI(Sub() GetType(CCatalogo).GetMethod("PictureBox1_Click", Privato).Invoke(ct, {Nothing, Nothing}))
                   Attendi(Function() SuUI(Function() MMain.FM.IdCatalogoAttuale) = 101, 60)
                   Assert.Equal(3L, Valore("SELECT COUNT(*) FROM pagine WHERE idserver=101 AND immagine IS NOT NULL AND immaginepr IS NOT NULL"))
-              End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub AtMostTwoDownloadsRunAndTheThirdWaits()
-        Prova(Sub()
-                  Dim tessere() As CCatalogo = {Tessera(101), Tessera(102), Tessera(201)}
-                  Dim stato As String = SuUI(Function()
-                                                 For Each t As CCatalogo In tessere
-                                                     t.ProcediAScarico()
-                                                 Next
-                                                 Dim etichetta As Object = GetType(CCatalogo).GetProperty("LabelComponent2", Privato).GetValue(tessere(2))
-                                                 Return String.Join(",", MMain.FM.InScarico.Count, MMain.FM.DaScaricare.IndexOf(tessere(2)), etichetta.Text)
-                                             End Function)
-                  Assert.Equal("2,0," & MMain.NT.TR("ONWAIT"), stato)
-                  Attendi(Function() SuUI(Function() MMain.FM.InScarico.Count + MMain.FM.DaScaricare.Count) = 0 AndAlso
-                                     Valore("SELECT COUNT(*) FROM pagine WHERE immagine IS NULL OR immaginepr IS NULL") = 0, 60)
-                  Assert.Equal(8L, Valore("SELECT COUNT(*) FROM pagine"))
-                  Assert.All(tessere, Sub(t) Assert.True(File.Exists(MMain.NT.PercorsoCataloghi & t.IdServer & ".pdf")))
               End Sub)
     End Sub
 

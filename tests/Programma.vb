@@ -37,6 +37,7 @@ Public Module Programma
                                         MMain.Main()
                                     End Sub)
         Filo.SetApartmentState(Threading.ApartmentState.STA)
+        Filo.IsBackground = True
         Filo.Start()
         Attendi(Function() MMain.FM IsNot Nothing AndAlso MMain.FM.IsHandleCreated AndAlso MMain.FM.Visible, 120)
         ' The form shows itself early in its Load, then lays out one strip per category.

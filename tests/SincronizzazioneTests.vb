@@ -4,6 +4,7 @@ Public Class SincronizzazioneTests
     <Fact>
     Public Sub SyncInsertsThenUpdatesAndDeletes()
         Using s As New Server
+            File.WriteAllText(s.Dati & "notifiche.json", "[]")
             NuovoDatabase()
             Avvia()
             Try
