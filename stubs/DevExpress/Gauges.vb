@@ -1,6 +1,7 @@
 ' Stand-in for the control suite: the gauge, a circular range bar over a scale with text labels.
 ' The gauge is drawn in its own units (the scale's Center, the labels' Position), fitted into the
-' gauge's Bounds, which are scaled with the control. Values and texts set from any thread repaint it.
+' gauge's Bounds, which are scaled with the control, over its background image dimmed. Values and
+' texts set from any thread repaint it.
 
 Imports DevExpress.StandIn
 
