@@ -16,22 +16,9 @@ Public Class CatalogoTests
                     End Function)
     End Function
 
-    Private Shared Sub Prova(test As Action)
-        Using s As New Server
-            File.WriteAllText(s.Dati & "notifiche.json", "[]")
-            NuovoDatabase()
-            Avvia()
-            Try
-                test()
-            Finally
-                Chiudi()
-            End Try
-        End Using
-    End Sub
-
     <Fact>
     Public Sub DownloadExtractsThePagesAndOpensTheCatalogue()
-        Prova(Sub()
+        SulCampione(Sub(s)
                   Dim ct As CCatalogo = Tessera(101)
                   SuUI(Sub()
                            MMain.NT.EseguiSQL("DELETE FROM pagine WHERE idserver=101", MMain.Errore)
@@ -64,7 +51,7 @@ Public Class CatalogoTests
 
     <Fact>
     Public Sub AnUnreadablePdfIsRemovedWithBreakcat()
-        Prova(Sub()
+        SulCampione(Sub(s)
                   Dim pdf As String = MMain.NT.PercorsoCataloghi & "101.pdf"
                   File.WriteAllText(pdf, "non un pdf")
                   MMain.FM.BeginInvoke(Sub() MMain.FM.IdCatalogoAttuale = 101)

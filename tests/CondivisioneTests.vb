@@ -8,11 +8,8 @@ Public Class CondivisioneTests
         Environment.SetEnvironmentVariable("PATH", Radice & "stubs/bin:" & Environment.GetEnvironmentVariable("PATH"))
     End Sub
 
-    ''' <summary>Starts on the sample with its first catalogue downloaded and open at page 2.</summary>
+    ''' <summary>Opens the sample's first catalogue, downloaded, at page 2.</summary>
     Private Sub ApriCatalogo(s As Server)
-        File.WriteAllText(s.Dati & "notifiche.json", "[]")
-        NuovoDatabase()
-        Avvia()
         File.Copy(s.Dati & "cucine-moderne.pdf", MMain.NT.PercorsoCataloghi & "101.pdf", True)
         SuUI(Sub() MMain.FM.IdCatalogoAttuale = 101)
         SuUI(Sub() MMain.FM.PdfViewer1.CurrentPageNumber = 2)
@@ -36,9 +33,8 @@ Public Class CondivisioneTests
 
     <Fact>
     Public Sub MailOfAPageAndMailToTheFirm()
-        Using s As New Server
-            ApriCatalogo(s)
-            Try
+        SulCampione(Sub(s)
+                ApriCatalogo(s)
                 Dim parti As List(Of Byte()) = Nothing
                 Premi("MAIL")
                 Dim mail As String = UltimaMail(parti)
@@ -58,17 +54,13 @@ Public Class CondivisioneTests
 
                 Gestore(MMain.FM, "NavButton18_ElementClick", Nothing, Nothing)
                 Assert.Contains("To: info@vetrina.example" & vbCrLf, UltimaMail(parti))
-            Finally
-                Chiudi()
-            End Try
-        End Using
+                    End Sub)
     End Sub
 
     <Fact>
     Public Sub SaveImageCopiesThePageWhereTheDialogSays()
-        Using s As New Server
-            ApriCatalogo(s)
-            Try
+        SulCampione(Sub(s)
+                ApriCatalogo(s)
                 Dim destinazione As String = Path.GetTempPath() & Guid.NewGuid.ToString("N") & ".jpg"
                 For Each conferma As Boolean In {False, True}
                     Premi("IMMAGINE", False)
@@ -86,9 +78,6 @@ Public Class CondivisioneTests
                     Assert.Equal(1024, Math.Max(img.Width, img.Height))
                 End Using
                 File.Delete(destinazione)
-            Finally
-                Chiudi()
-            End Try
-        End Using
+                    End Sub)
     End Sub
 End Class

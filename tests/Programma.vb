@@ -77,4 +77,18 @@ Public Module Programma
         Dim m As Reflection.MethodInfo = oggetto.GetType().GetMethod(nome, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
         SuUI(Sub() m.Invoke(oggetto, argomenti))
     End Sub
+
+    ''' <summary>Runs a test on the program started against the server stand-in's sample, without notices.</summary>
+    Public Sub SulCampione(test As Action(Of Server))
+        Using s As New Server
+            File.WriteAllText(s.Dati & "notifiche.json", "[]")
+            NuovoDatabase()
+            Avvia()
+            Try
+                test(s)
+            Finally
+                Chiudi()
+            End Try
+        End Using
+    End Sub
 End Module

@@ -3,11 +3,7 @@ Imports Newtonsoft.Json.Linq
 Public Class SincronizzazioneTests
     <Fact>
     Public Sub SyncInsertsThenUpdatesAndDeletes()
-        Using s As New Server
-            File.WriteAllText(s.Dati & "notifiche.json", "[]")
-            NuovoDatabase()
-            Avvia()
-            Try
+        SulCampione(Sub(s)
                 Assert.Equal(2L, Valore("SELECT COUNT(*) FROM categorie"))
                 Assert.Equal(3L, Valore("SELECT COUNT(*) FROM documenti"))
                 Assert.Equal(8L, Valore("SELECT COUNT(*) FROM pagine"))
@@ -41,19 +37,12 @@ Public Class SincronizzazioneTests
                 Assert.False(File.Exists(MMain.NT.PercorsoCataloghi & "201.pdf"))
                 Assert.Contains("Apro il programma", File.ReadAllText(s.Dati & "eventi.jsonl"))
                 Assert.Equal(0L, Valore("SELECT COUNT(*) FROM eventi"))
-            Finally
-                Chiudi()
-            End Try
-        End Using
+                    End Sub)
     End Sub
 
     <Fact>
     Public Sub DownloadedOnlyShowsDownloadedTilesAndTheXDeletesThePdf()
-        Using s As New Server
-            File.WriteAllText(s.Dati & "notifiche.json", "[]")
-            NuovoDatabase()
-            Avvia()
-            Try
+        SulCampione(Sub(s)
                 File.Copy(s.Dati & "cucine-moderne.pdf", MMain.NT.PercorsoCataloghi & "101.pdf", True)
                 SuUI(Sub() MMain.FM.CaricaDati())
                 Gestore(MMain.FM, "NavButton13_ElementClick", Nothing, Nothing)
@@ -71,9 +60,6 @@ Public Class SincronizzazioneTests
                 Gestore(MMain.FM, "NavButton14_ElementClick", Nothing, Nothing)
                 Assert.Equal(2, striscia.Cataloghi.Count)
                 Assert.True(tessera.DaScaricare)
-            Finally
-                Chiudi()
-            End Try
-        End Using
+                    End Sub)
     End Sub
 End Class
