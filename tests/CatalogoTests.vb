@@ -34,7 +34,11 @@ Public Class CatalogoTests
                   Assert.Equal(0L, Valore("SELECT badge FROM documenti WHERE idserver=101"))
                   Assert.Equal(1L, Valore("SELECT COUNT(*) FROM eventi WHERE descrizione='Apro catalogo Cucine Moderne 2026(Rev. 1)' AND idcatalogo=101"))
 
+                  ' The catalogue opens fitting the page's width; "Fit" shows the whole page (the sample's are 420 x 595 pt).
+                  Dim vista As Size = SuUI(Function() MMain.FM.PdfViewer1.ClientSize)
+                  Assert.Equal(75 * vista.Width / 420, SuUI(Function() MMain.FM.PdfViewer1.ZoomFactor), 3)
                   Dim adatta As Single = Premi("NavButton22")
+                  Assert.Equal(75 * Math.Min(vista.Width / 420, vista.Height / 595), adatta, 3)
                   Assert.Equal(adatta + 5, Premi("NavButton21"), 3)
                   Assert.Equal(adatta, Premi("NavButton20"), 3)
                   Premi("NavButton2")

@@ -1,5 +1,3 @@
-Imports DevExpress.XtraBars
-
 Public Class CondivisioneTests
     Private Shared ReadOnly Registro As String = Path.GetTempFileName()
 
@@ -15,26 +13,44 @@ Public Class CondivisioneTests
         SuUI(Sub() MMain.FM.PdfViewer1.CurrentPageNumber = 2)
     End Sub
 
-    ''' <summary>Clicks a share menu item; one that opens a dialog is clicked without waiting for it.</summary>
-    Private Sub Premi(verbo As String, Optional attendi As Boolean = True)
-        Dim clic As Action = Sub() MMain.FM.PremoBottonePOP(Nothing, New ItemClickEventArgs(New BarButtonItem With {.Tag = {verbo}}))
+    ''' <summary>Opens the Share menu with a click on its button and clicks the item of that caption; one
+    ''' that opens a dialog is clicked without waiting for it.</summary>
+    Private Sub Premi(voce As String, Optional attendi As Boolean = True)
+        PagineTests.Premi(MMain.FM.NavButton7)
+        Dim menu As ContextMenuStrip = SuUI(Function() CType(GetType(ToolStripManager).GetField("toolstrips", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).
+                                           GetValue(Nothing), List(Of WeakReference)).Select(Function(w) w.Target).OfType(Of ContextMenuStrip).Last(Function(m) m.Visible))
+        Assert.Equal({"SHAREPAGEON", "FACEBOOK", "TWITTER", "MAIL", "SAVEIM", "", "PRINT"}.Select(Function(t) If(t = "", "", MMain.NT.TR(t))),
+                     SuUI(Function() menu.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text).ToArray()))
+        Dim clic As Action = Sub()
+                                 menu.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = MMain.NT.TR(voce)).PerformClick()
+                                 menu.Close()
+                             End Sub
         If attendi Then SuUI(clic) Else MMain.FM.BeginInvoke(clic)
     End Sub
 
+    ''' <summary>What the desktop's opener was last handed.</summary>
+    Private Function Aperto() As String
+        Attendi(Function() File.ReadAllText(Registro).Trim() <> "", 20)
+        Aperto = File.ReadAllLines(Registro).Last()
+        File.WriteAllText(Registro, "")
+    End Function
+
     ''' <summary>What the mail program was last handed: the draft's headers and its base64 parts, decoded.</summary>
     Private Function UltimaMail(ByRef parti As List(Of Byte())) As String
-        Attendi(Function() File.ReadAllText(Registro).Trim() <> "", 20)
-        Dim testo As String = File.ReadAllText(File.ReadAllLines(Registro).Last().Trim(""""c))
-        File.WriteAllText(Registro, "")
+        Dim bozza As String = Aperto()
+        Assert.DoesNotContain("\", bozza)
+        Dim testo As String = File.ReadAllText(bozza)
         Dim blocchi() As String = testo.Split({"--" & testo.Split(""""c)(1)}, StringSplitOptions.None)
         parti = blocchi.Skip(1).Take(blocchi.Length - 2).Select(Function(b) Convert.FromBase64String(b.Substring(b.IndexOf(vbCrLf & vbCrLf)))).ToList()
         Return testo
     End Function
 
     <Fact>
-    Public Sub MailOfAPageAndMailToTheFirm()
+    Public Sub ShareOnFacebookMailOfAPageAndMailToTheFirm()
         SulCampione(Sub(s)
                 ApriCatalogo(s)
+                Premi("FACEBOOK")
+                Assert.Equal("https://www.facebook.com/sharer/sharer.php?u=" & Valore("SELECT linkimmagine FROM pagine WHERE idserver=101 AND npagina=2"), Aperto())
                 Dim parti As List(Of Byte()) = Nothing
                 Premi("MAIL")
                 Dim mail As String = UltimaMail(parti)
@@ -63,7 +79,7 @@ Public Class CondivisioneTests
                 ApriCatalogo(s)
                 Dim destinazione As String = Path.GetTempPath() & Guid.NewGuid.ToString("N") & ".jpg"
                 For Each conferma As Boolean In {False, True}
-                    Premi("IMMAGINE", False)
+                    Premi("SAVEIM", False)
                     Attendi(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.Text = MMain.NT.TR("SAVEIM")), 20)
                     Dim dialogo As Form = Application.OpenForms.Cast(Of Form).First(Function(f) f.Text = MMain.NT.TR("SAVEIM"))
                     dialogo.Invoke(Sub()

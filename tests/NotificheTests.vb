@@ -15,8 +15,8 @@ Public Class NotificheTests
                             msg = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name.Contains("MessageBox"))
                             Return msg IsNot Nothing
                         End Function, 30)
-                ' The message is the one for updated catalogues (MSUPCAT); the reload waits for it.
-                Assert.True(SuUI(Function() MMain.FM.CataloghiAggiornati AndAlso Not MMain.FM.NuoviCataloghi))
+                ' The message is the one for updated catalogues; the reload waits for it.
+                Assert.Equal(MMain.NT.TR("MSUPCAT"), msg.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(msg))
                 Dim vecchia As CStriscia = SuUI(Function() MMain.FM.ElencoStriscie(0))
                 File.Copy(s.Dati & "cucine-classiche.pdf", MMain.NT.PercorsoCataloghi & "102.pdf", True)
                 msg.BeginInvoke(Sub() msg.Close())

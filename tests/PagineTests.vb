@@ -48,7 +48,7 @@ Public Class PagineTests
              End Sub)
     End Sub
 
-    Private Shared Sub Premi(b As NavButton, Optional p As TileNavPane = Nothing)
+    Friend Shared Sub Premi(b As NavButton, Optional p As TileNavPane = Nothing)
         p = If(p, MMain.FM.TileNavPane1)
         Clic(p, Centro(SuUI(Function() Enumerable.Range(0, p.Width).Select(Function(x) p.ViewInfo.CalcHitInfo(New Point(x, 5))).
                                       First(Function(h) h.InButton AndAlso h.ButtonInfo.Button Is b).ButtonInfo.Bounds)), "OnMouseClick")
@@ -145,10 +145,11 @@ Public Class PagineTests
 
         Premi(MMain.FM.NavButton6)
         Assert.Equal(togli, stato())
+        SuUI(Sub() MMain.FM.PdfViewer1.CurrentPageNumber = 1)
         Clic(pref.GridControl1, Rosso(pref.GridControl1))
         Assert.Equal(aggiungi, stato())
         Assert.Empty(Schede(pref.LayoutView1))
         Assert.True(SuUI(Function() pref.Contenitore.Visible))
-        Assert.Equal(2, Pagina())
+        Assert.Equal(1, Pagina())
     End Sub
 End Class

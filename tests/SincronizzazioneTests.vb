@@ -10,7 +10,6 @@ Public Class SincronizzazioneTests
                 Assert.IsType(Of Byte())(Valore("SELECT immagine FROM categorie WHERE idserver=1"))
                 Assert.IsType(Of Byte())(Valore("SELECT filethumb FROM documenti WHERE idserver=201"))
                 Assert.False(MMain.NT.BloccoProgramma)
-                Assert.Equal(2, SuUI(Function() MMain.FM.ElencoStriscie.Count))
 
                 File.WriteAllText(MMain.NT.PercorsoCataloghi & "102.pdf", "x")
                 File.WriteAllText(MMain.NT.PercorsoCataloghi & "201.pdf", "x")

@@ -82,6 +82,7 @@ Namespace DevExpress.XtraBars.Navigation
         End Sub
         Friend Sub OnClick()
             RaiseEvent ElementClick(Me, New NavElementEventArgs(Me))
+            Pane.Invalidate()
         End Sub
     End Class
 

@@ -96,8 +96,8 @@ Namespace DevExpress.XtraPdfViewer
                 Dim l As Single = 100 * ClientSize.Width / (p.Width * PixelPerPunto)
                 Dim a As Single = 100 * ClientSize.Height / (p.Height * PixelPerPunto)
                 Select Case _zoomMode
-                    Case PdfZoomMode.FitToVisible : Return Math.Min(l, a)
-                    Case PdfZoomMode.PageLevel, PdfZoomMode.FitToWidth : Return l
+                    Case PdfZoomMode.PageLevel : Return Math.Min(l, a)
+                    Case PdfZoomMode.FitToVisible, PdfZoomMode.FitToWidth : Return l
                     Case PdfZoomMode.ActualSize : Return 100
                 End Select
                 Return _zoom
