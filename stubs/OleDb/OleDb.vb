@@ -77,56 +77,20 @@ Namespace Global.System.Data.OleDb
             End SyncLock
         End Function
 
-        ' Runs the statement and reads all its rows at once, so no SQLite statement stays open:
-        ' the program reads only RecordsAffected and never closes this reader.
+        ' Runs the statement to its end, so no SQLite statement stays open: the program reads only
+        ' RecordsAffected and never closes this reader.
         Public Function ExecuteReader() As OleDbDataReader
-            Dim t As New DataTable
-            Dim n As Integer
-            SyncLock Connection
-                Using c As SqliteCommand = Build(), r As SqliteDataReader = c.ExecuteReader()
-                    t.Load(r)
-                    n = r.RecordsAffected
-                End Using
-            End SyncLock
-            Return New OleDbDataReader(t, n)
+            Return New OleDbDataReader(ExecuteNonQuery())
         End Function
     End Class
 
-    ' The rows of one statement, already in memory: a small reader (Read, Item, Close)
-    ' that also gives the count of rows an INSERT, UPDATE or DELETE changed.
+    ' What the program reads of a statement run through ExecuteReader: the count of rows an INSERT,
+    ' UPDATE or DELETE changed.
     Public Class OleDbDataReader
-        Private ReadOnly _rows As DataTableReader
         Public ReadOnly Property RecordsAffected As Integer
 
-        Friend Sub New(t As DataTable, affected As Integer)
-            _rows = t.CreateDataReader()
+        Friend Sub New(affected As Integer)
             RecordsAffected = affected
-        End Sub
-
-        Public ReadOnly Property FieldCount As Integer
-            Get
-                Return _rows.FieldCount
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(name As String) As Object
-            Get
-                Return _rows(name)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(i As Integer) As Object
-            Get
-                Return _rows(i)
-            End Get
-        End Property
-
-        Public Function Read() As Boolean
-            Return _rows.Read()
-        End Function
-
-        Public Sub Close()
-            _rows.Close()
         End Sub
     End Class
 
