@@ -15,9 +15,6 @@ Namespace DevExpress.XtraBars.Navigation
 
     Public Enum ScrollBarMode
         [Default]
-        Touch
-        Fluent
-        Hidden
     End Enum
 
     Public Class ElementClickEventArgs
@@ -80,7 +77,7 @@ Namespace DevExpress.XtraBars.Navigation
         Private Aggiornamento As Integer
         ' Where each shown element was drawn at the last paint (unscrolled coordinates).
         Private ReadOnly Posti As New List(Of Tuple(Of AccordionControlElement, Rectangle))
-        Private Sopra, Premuto As AccordionControlElement
+        Private Sopra As AccordionControlElement
 
         Public Sub New()
             Elements.Owner = Me
@@ -106,7 +103,7 @@ Namespace DevExpress.XtraBars.Navigation
         ''' <summary>The element's appearances in its state, most particular first: its own, the groups', the control's.</summary>
         Private Function Aspetti(el As AccordionControlElement) As List(Of StandIn.Appearance)
             Dim stato As Func(Of StateAppearances, StandIn.Appearance) =
-                Function(s) If(Not el.Enabled, s.Disabled, If(el Is Premuto, s.Pressed, If(el Is Sopra, s.Hovered, s.Normal)))
+                Function(s) If(Not el.Enabled, s.Disabled, If(el Is Sopra, s.Hovered, s.Normal))
             Dim a As New List(Of StandIn.Appearance) From {stato(el.Appearance), el.Appearance.Normal}
             If el.Style = ElementStyle.Group Then a.AddRange({stato(Appearance.Group), Appearance.Group.Normal})
             a.Add(Appearance.AccordionControl)
@@ -209,18 +206,6 @@ Namespace DevExpress.XtraBars.Navigation
         Protected Overrides Sub OnMouseLeave(e As EventArgs)
             MyBase.OnMouseLeave(e)
             Sopra = Nothing
-            Invalidate()
-        End Sub
-
-        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
-            MyBase.OnMouseDown(e)
-            Premuto = ElementoIn(e.Location)
-            Invalidate()
-        End Sub
-
-        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
-            MyBase.OnMouseUp(e)
-            Premuto = Nothing
             Invalidate()
         End Sub
 

@@ -7,20 +7,11 @@ Namespace DevExpress.XtraBars
         None
         Top
         Bottom
-        Left
-        Right
-        Standalone
     End Enum
 
     <Flags>
     Public Enum BarCanDockStyle
-        None = 0
-        Floating = 1
-        Top = 2
         Bottom = 4
-        Left = 8
-        Right = 16
-        Standalone = 32
         All = 63
     End Enum
 
@@ -95,8 +86,6 @@ Namespace DevExpress.XtraBars
         Public Property MainMenu As Bar
         Public Property StatusBar As Bar
         Public Property MaxItemId As Integer
-        Public Sub New()
-        End Sub
         Public Sub New(container As IContainer)
             MyBase.New(container)
         End Sub
@@ -107,8 +96,6 @@ Namespace DevExpress.XtraBars
         Inherits InitComponent
         Private ReadOnly _items As New List(Of BarItem)
         Public Property Manager As BarManager
-        Public Sub New()
-        End Sub
         Public Sub New(container As IContainer)
             MyBase.New(container)
         End Sub

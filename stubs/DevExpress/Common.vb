@@ -107,34 +107,24 @@ End Namespace
 
 Namespace DevExpress.Utils
     Public Enum DefaultBoolean
-        [True]
         [False]
         [Default]
     End Enum
 
     Public Enum Trimming
         [Default]
-        None
-        Character
-        Word
         EllipsisCharacter
-        EllipsisWord
-        EllipsisPath
     End Enum
 
     Public Enum GroupElementLocation
         [Default]
-        BeforeText
         AfterText
     End Enum
 End Namespace
 
 Namespace DevExpress.LookAndFeel
     Public Enum LookAndFeelStyle
-        Flat
         UltraFlat
-        Style3D
-        Office2003
         Skin
     End Enum
 
@@ -148,22 +138,16 @@ End Namespace
 
 Namespace DevExpress.Skins
     Public NotInheritable Class SkinManager
-        Public Shared Property FormSkinsEnabled As Boolean
-        Public Shared Property MdiFormSkinsEnabled As Boolean
         Public Shared Sub EnableFormSkins()
-            FormSkinsEnabled = True
         End Sub
         Public Shared Sub EnableMdiFormSkins()
-            MdiFormSkinsEnabled = True
         End Sub
     End Class
 End Namespace
 
 Namespace DevExpress.UserSkins
     Public NotInheritable Class BonusSkins
-        Public Shared Property Registered As Boolean
         Public Shared Sub Register()
-            Registered = True
         End Sub
     End Class
 End Namespace

@@ -16,7 +16,6 @@ Namespace DevExpress.XtraEditors
         [Default]
         None
         Horizontal
-        Vertical
     End Enum
 
     Public Class LabelControl
@@ -59,12 +58,6 @@ Namespace DevExpress.XtraEditors.Controls
     Public Enum BorderStyles
         [Default]
         NoBorder
-        Simple
-        Flat
-        HotFlat
-        UltraFlat
-        Style3D
-        Office2003
     End Enum
 End Namespace
 
@@ -76,7 +69,6 @@ Namespace DevExpress.XtraEditors.Repository
     Public Class RepositoryItemPictureEdit
         Inherits RepositoryItem
         Public Property ShowMenu As Boolean = True
-        Public Property SizeMode As PictureBoxSizeMode = PictureBoxSizeMode.Zoom
     End Class
 End Namespace
 
@@ -142,12 +134,10 @@ Namespace DevExpress.XtraSplashScreen
     ''' <summary>Shows a wait form of the given type over its owner form, and passes it caption and description.</summary>
     Public Class SplashScreenManager
         Inherits Component
-        Private ReadOnly _owner As Form
         Private ReadOnly _formType As Type
         Private _form As XtraWaitForm.WaitForm
         Public Property ClosingDelay As Integer
         Public Sub New(owner As Form, formType As Type, useFadeIn As Boolean, useFadeOut As Boolean)
-            _owner = owner
             _formType = formType
         End Sub
         Public Sub ShowWaitForm()

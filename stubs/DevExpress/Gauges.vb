@@ -123,7 +123,6 @@ Namespace DevExpress.XtraGauges.Win.Gauges.Circular
         Public Property Center As Core.Base.PointF2D
         Public Property StartAngle As Single
         Public Property EndAngle As Single
-        Public Property MinValue As Single
         Public Property MaxValue As Single = 100
         Public Property Value As Single
         Public Property MajorTickCount As Integer

@@ -8,7 +8,6 @@ Imports DevExpress.StandIn
 Namespace DevExpress.XtraLayout
     Public Enum SizeConstraintsType
         [Default]
-        SupportHorzAlignment
         Custom
     End Enum
 
@@ -27,7 +26,6 @@ End Namespace
 Namespace DevExpress.XtraGrid.Views.Base
     Public Enum ShowFilterPanelMode
         [Default]
-        ShowAlways
         Never
     End Enum
 
@@ -64,9 +62,6 @@ Namespace DevExpress.XtraGrid.Views.Layout
         SingleRecord
         Row
         Column
-        MultiRow
-        MultiColumn
-        Carousel
     End Enum
 
     Public Class LayoutViewField
@@ -236,7 +231,7 @@ Namespace DevExpress.XtraGrid
             Set(value As Object)
                 If Righe IsNot Nothing Then RemoveHandler Righe.ListChanged, AddressOf Dispone
                 _dataSource = value
-                Righe = If(TypeOf value Is DataTable, DirectCast(value, DataTable).DefaultView, TryCast(value, DataView))
+                Righe = TryCast(value, DataTable)?.DefaultView
                 If Righe IsNot Nothing Then AddHandler Righe.ListChanged, AddressOf Dispone
                 BarraO.Value = 0
                 BarraV.Value = 0

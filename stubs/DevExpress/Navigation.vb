@@ -12,15 +12,11 @@ Namespace DevExpress.XtraBars.Navigation
 
     Public Enum TileBarItemSize
         [Default]
-        Medium
-        Wide
     End Enum
 
     Public Class NavElementEventArgs
         Inherits EventArgs
-        Public ReadOnly Property Element As NavButton
         Public Sub New(element As NavButton)
-            Me.Element = element
         End Sub
     End Class
 
@@ -114,9 +110,7 @@ Namespace DevExpress.XtraBars.Navigation
 
     Public Class NavButtonInfo
         Public ReadOnly Property Bounds As Rectangle
-        Public ReadOnly Property Button As NavButton
         Public Sub New(button As NavButton)
-            Me.Button = button
             Bounds = button.Bounds
         End Sub
     End Class

@@ -1,6 +1,6 @@
 ' Stand-in for the control suite: the PDF viewer. A renderer is not rebuilt: it hands on to
 ' poppler-utils (pdfinfo for the pages and their sizes, pdftoppm for the page images). It shows one
-' page at a time; the mouse wheel, the arrow and page keys move through the pages, and dragging moves
+' page at a time; the mouse wheel moves through the pages, and dragging moves
 ' a page larger than the view. Loading and rendering need no window, so they work off the UI thread.
 
 Imports DevExpress.StandIn
@@ -22,9 +22,6 @@ Namespace DevExpress.XtraPdfViewer
     Public Enum PdfNavigationPaneVisibility
         [Default]
         Hidden
-        Visible
-        Collapsed
-        Expanded
     End Enum
 
     Public Class PdfPopupMenuShowingEventArgs
@@ -218,20 +215,6 @@ Namespace DevExpress.XtraPdfViewer
         Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
             MyBase.OnMouseWheel(e)
             Sfoglia(If(e.Delta > 0, -1, 1))
-        End Sub
-
-        Protected Overrides Function IsInputKey(keyData As Keys) As Boolean
-            Return keyData = Keys.Up OrElse keyData = Keys.Down OrElse keyData = Keys.Left OrElse keyData = Keys.Right OrElse MyBase.IsInputKey(keyData)
-        End Function
-
-        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
-            MyBase.OnKeyDown(e)
-            Select Case e.KeyCode
-                Case Keys.PageDown, Keys.Right : CurrentPageNumber = Pagina + 1
-                Case Keys.PageUp, Keys.Left : CurrentPageNumber = Pagina - 1
-                Case Keys.Down : Sfoglia(1)
-                Case Keys.Up : Sfoglia(-1)
-            End Select
         End Sub
 
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)

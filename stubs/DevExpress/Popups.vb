@@ -1,25 +1,18 @@
-' Stand-in for the control suite: the flyout panel (shown on its owner's form, placed on the owner's
-' bounds as its anchor says), the alert window (a small window at the bottom right of the screen that
-' closes by itself), the taskbar assistant, the adorner manager and the vertical grid.
+' Stand-in for the control suite: the flyout panel (shown on its owner's form at the bottom of the
+' owner's bounds, the program's one anchor), the alert window (a small window at the bottom right
+' of the screen that closes by itself), the taskbar assistant, the adorner manager and the vertical grid.
 
 Imports DevExpress.StandIn
 
 Namespace DevExpress.Utils.Win
     Public Enum PopupToolWindowAnchor
-        TopLeft
-        TopRight
-        Top
         Bottom
-        Left
-        Right
-        Center
-        Manual
     End Enum
 End Namespace
 
 Namespace DevExpress.Utils
     Public Class FlyoutPanelOptions
-        Public Property AnchorType As Win.PopupToolWindowAnchor = Win.PopupToolWindowAnchor.TopLeft
+        Public Property AnchorType As Win.PopupToolWindowAnchor
         Public Property CloseOnHidingOwner As Boolean = True
     End Class
 
@@ -31,22 +24,12 @@ Namespace DevExpress.Utils
         Public ReadOnly Property LookAndFeel As New LookAndFeel.LookAndFeelSettings
         Public ReadOnly Property IsPopupOpen As Boolean
 
-        ''' <summary>Moves the panel onto the owner's form, on top, placed on the owner's bounds as the anchor says.</summary>
+        ''' <summary>Moves the panel onto the owner's form, on top, at the bottom of the owner's bounds, centred across.</summary>
         Public Sub ShowPopup()
             Dim f As Form = OwnerControl.FindForm()
             If Parent IsNot f Then f.Controls.Add(Me)
             Dim r As Rectangle = f.RectangleToClient(OwnerControl.RectangleToScreen(OwnerControl.ClientRectangle))
-            Dim x As Integer = r.X + (r.Width - Width) \ 2, y As Integer = r.Y + (r.Height - Height) \ 2
-            Select Case Options.AnchorType
-                Case Win.PopupToolWindowAnchor.TopLeft : x = r.X : y = r.Y
-                Case Win.PopupToolWindowAnchor.TopRight : x = r.Right - Width : y = r.Y
-                Case Win.PopupToolWindowAnchor.Top : y = r.Y
-                Case Win.PopupToolWindowAnchor.Bottom : y = r.Bottom - Height
-                Case Win.PopupToolWindowAnchor.Left : x = r.X
-                Case Win.PopupToolWindowAnchor.Right : x = r.Right - Width
-                Case Win.PopupToolWindowAnchor.Manual : x = Left : y = Top
-            End Select
-            Location = New Point(x, y)
+            Location = New Point(r.X + (r.Width - Width) \ 2, r.Bottom - Height)
             _IsPopupOpen = True
             Visible = True
             BringToFront()
