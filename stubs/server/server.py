@@ -3,20 +3,21 @@
 and for its update FTP server (ftp://203.0.113.10/), for VETRINA.
 
 Everything is read from a data folder given on the command line:
-  DATA_DIR/catalogo.json   categories and their documents (see README)
+  DATA_DIR/catalogo.json   {"categorie": [{"id", "nome", "immagine", "documenti": [{"id", "nome",
+                           "rev_label", "tid", "file", "file_thumb", "pages": [page text, ...]}]}]}
+                           as in sample/; what is left out takes the defaults of categories()
   DATA_DIR/notifiche.json  notices (a list)
   DATA_DIR/<files>         PDFs and images, served as http://pdfapp.example/files/<name>
   DATA_DIR/updates/*.PK    update packages, listed by /updates and served over FTP
   DATA_DIR/eventi.jsonl    written: the events posted with action=data, one JSON per line
 
 Usage: python3 server.py DATA_DIR [--port 8099] [--ftp-port 2121]
-                         [--ftp-user U] [--ftp-password P] [--verbose]
 The client reaches it through http_proxy=http://127.0.0.1:PORT, so the request line holds
 an absolute URL; its host is ignored. Port 0 picks a free port; the "ready" line shows it.
 Needs Debian's python3-pyftpdlib, and pdftotext (poppler-utils) only when a document in
 catalogo.json has no "pages".
 """
-import argparse, json, logging, mimetypes, os, signal, subprocess, sys, tempfile, threading
+import argparse, json, logging, mimetypes, os, signal, subprocess, tempfile, threading
 from http.server import BaseHTTPRequestHandler, ThreadingHTTPServer
 from urllib.parse import urlsplit, parse_qs, quote, unquote
 
@@ -123,11 +124,9 @@ def error(code, message):
 
 class Handler(BaseHTTPRequestHandler):
     protocol_version = "HTTP/1.1"   # keep-alive, Content-Length, "Expect: 100-continue" answered
-    verbose = False
 
-    def log_message(self, fmt, *args):
-        if self.verbose:
-            sys.stderr.write("http: " + fmt % args + "\n")
+    def log_message(self, fmt, *args):   # quiet
+        pass
 
     def send(self, status, body, ctype="application/json; charset=utf-8"):
         if not isinstance(body, bytes):
@@ -136,8 +135,7 @@ class Handler(BaseHTTPRequestHandler):
         self.send_header("Content-Type", ctype)
         self.send_header("Content-Length", str(len(body)))
         self.end_headers()
-        if self.command != "HEAD":
-            self.wfile.write(body)
+        self.wfile.write(body)
 
     def do_GET(self, body=None):
         parts = urlsplit(self.path)
@@ -153,8 +151,6 @@ class Handler(BaseHTTPRequestHandler):
             self.send(200, self.action(query.get("action", ""), query, body))
         except (ValueError, KeyError, TypeError, AttributeError) as e:
             self.send(200, error(500, "bad data: %r" % e))
-
-    do_HEAD = do_GET
 
     def do_POST(self):
         length = int(self.headers.get("Content-Length") or 0)
@@ -209,15 +205,11 @@ def main():
     ap.add_argument("data_dir")
     ap.add_argument("--port", type=int, default=8099)
     ap.add_argument("--ftp-port", type=int, default=2121)
-    ap.add_argument("--ftp-user", default="<FTP_USER>")
-    ap.add_argument("--ftp-password", default="<FTP_PASSWORD>")
-    ap.add_argument("--verbose", action="store_true", help="log requests to stderr")
     a = ap.parse_args()
     DATA = os.path.abspath(a.data_dir)
     if not os.path.isdir(DATA):
         ap.error("no such folder: " + DATA)
-    logging.basicConfig(level=logging.INFO if a.verbose else logging.WARNING, stream=sys.stderr)
-    Handler.verbose = a.verbose
+    logging.basicConfig(level=logging.WARNING)   # pyftpdlib logs each connection otherwise
 
     from pyftpdlib.authorizers import DummyAuthorizer
     from pyftpdlib.handlers import FTPHandler
@@ -228,7 +220,7 @@ def main():
         empty = tempfile.TemporaryDirectory()
         home = empty.name
     auth = DummyAuthorizer()
-    auth.add_user(a.ftp_user, a.ftp_password, home, perm="elr")
+    auth.add_user("<FTP_USER>", "<FTP_PASSWORD>", home, perm="elr")   # VETRINA's login (CPrincipale)
     FTPHandler.authorizer = auth
     FTPHandler.banner = "update server stand-in"
     ftpd = FTPServer(("127.0.0.1", a.ftp_port), FTPHandler)
