@@ -50,8 +50,7 @@ Public Class PagineTests
 
     Friend Shared Sub Premi(b As NavButton, Optional p As TileNavPane = Nothing)
         p = If(p, MMain.FM.TileNavPane1)
-        Clic(p, Centro(SuUI(Function() Enumerable.Range(0, p.Width).Select(Function(x) p.ViewInfo.CalcHitInfo(New Point(x, 5))).
-                                      First(Function(h) h.InButton AndAlso b.GetType.GetField("Bounds", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(b).Equals(h.ButtonInfo.Bounds)).ButtonInfo.Bounds)), "OnMouseClick")
+        Clic(p, Centro(SuUI(Function() CType(b.GetType.GetField("Bounds", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(b), Rectangle))), "OnMouseClick")
     End Sub
 
     Private Shared Function Centro(r As Rectangle) As Point

@@ -261,7 +261,7 @@ Namespace DevExpress.XtraGrid
         End Property
 
         ''' <summary>Shows the scroll bar of the view's direction when the cards go past the grid.</summary>
-        Private Sub Dispone()
+        Private Sub Dispone(Optional sender As Object = Nothing, Optional e As ListChangedEventArgs = Nothing)
             If Vista Is Nothing Then Return
             Dim passo As Integer = If(Vista.InRiga, Vista.Scheda().Width, Vista.Scheda().Height) + Views.Layout.LayoutView.Spazio
             Dim totale As Integer = If(Righe Is Nothing, 0, Righe.Count) * passo + Views.Layout.LayoutView.Spazio

@@ -16,8 +16,6 @@ Namespace DevExpress.XtraBars.Navigation
 
     Public Class NavElementEventArgs
         Inherits EventArgs
-        Public Sub New(element As NavButton)
-        End Sub
     End Class
 
     Public Delegate Sub NavElementClickEventHandler(sender As Object, e As NavElementEventArgs)
@@ -77,7 +75,7 @@ Namespace DevExpress.XtraBars.Navigation
             If Pane IsNot Nothing Then Pane.LayoutButtons()
         End Sub
         Friend Sub OnClick()
-            RaiseEvent ElementClick(Me, New NavElementEventArgs(Me))
+            RaiseEvent ElementClick(Me, New NavElementEventArgs)
             Pane.Invalidate()
         End Sub
     End Class

@@ -142,7 +142,6 @@ Namespace DevExpress.XtraPdfViewer
             End Try
         End Function
 
-        ''' <summary>The printer is a device: the pages are shown in a print preview, from which they print.</summary>
         ''' <summary>The printer is a device this machine lacks: the pages are shown as they would print.</summary>
         Public Sub Print()
             If PageCount = 0 Then Return
