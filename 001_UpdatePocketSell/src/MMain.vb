@@ -55,14 +55,14 @@ Module MMain
         Dim myS As New FSplash
         Try
             Dim FIS As New IO.FileInfo(System.Reflection.Assembly.GetExecutingAssembly.Location)
-            PercorsoProgramma = FIS.DirectoryName & "\"
+            PercorsoProgramma = FIS.DirectoryName & IO.Path.DirectorySeparatorChar
             PercorsoTEMP = PercorsoProgramma & "temp\"
 
             PercorsoTEMPUPDATE = PercorsoProgramma & "tempupdate"
             If Not IO.Directory.Exists(PercorsoTEMPUPDATE) Then
                 IO.Directory.CreateDirectory(PercorsoTEMPUPDATE)
             End If
-            PercorsoTEMPUPDATE = PercorsoTEMPUPDATE & "\"
+            PercorsoTEMPUPDATE = PercorsoTEMPUPDATE & IO.Path.DirectorySeparatorChar
 
             Dim FTXT As String() = IO.Directory.GetFiles(PercorsoProgramma, "*.exe")
             Dim DES As String = ""
@@ -143,7 +143,7 @@ Module MMain
                     End If
                 End If
                 If IO.File.Exists(PercorsoProgramma & DES & ".exe") Then
-                    Shell(Replace(PercorsoProgramma & DES & ".exe", "\", IO.Path.DirectorySeparatorChar), AppWinStyle.NormalFocus)
+                    Shell(PercorsoProgramma & DES & ".exe", AppWinStyle.NormalFocus)
                 End If
 
             End If

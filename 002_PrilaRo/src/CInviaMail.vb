@@ -36,7 +36,7 @@ Public Class CInviaMail
         Next
         sb.Append("--" & Separatore & "--" & vbCrLf)
 
-        Dim Bozza As String = (NT.PercorsoTemp & "mail_" & Guid.NewGuid.ToString("N") & ".eml").Replace("\", IO.Path.DirectorySeparatorChar)
+        Dim Bozza As String = NT.PercorsoTemp & "mail_" & Guid.NewGuid.ToString("N") & ".eml"
         IO.File.WriteAllText(Bozza, sb.ToString)
         NT.Apri(Bozza)
     End Sub

@@ -895,7 +895,7 @@ Public Class CPrincipale
 
                 End If
 
-                Shell(Replace(PercorsoProgramma & "UPOK.exe", "\", IO.Path.DirectorySeparatorChar), vbNormalFocus)
+                Shell(PercorsoProgramma & "UPOK.exe", vbNormalFocus)
                 End
             End If
 

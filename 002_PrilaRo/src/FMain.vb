@@ -343,7 +343,7 @@ Public Class FMain
                         ' CreateBitmap takes the page number and the largest edge in pixels, so
                         ' the saved page is at most 1024 px on its longer side.
                         img = PdfViewer1.CreateBitmap(PdfViewer1.CurrentPageNumber, 1024)
-                        img.Save(Replace(NT.PercorsoTemp & p, "\", IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
+                        img.Save(NT.PercorsoTemp & p, Imaging.ImageFormat.Jpeg)
                     Catch exx As Exception
                         MsgBox(exx.Message, vbExclamation + vbOKOnly, NT.NomeProgramma)
                         Exit Sub
@@ -404,7 +404,7 @@ Public Class FMain
 
                         Dim img As System.Drawing.Image
                         img = PdfViewer1.CreateBitmap(PdfViewer1.CurrentPageNumber, 1024)
-                        img.Save(Replace(NT.PercorsoTemp & p, "\", IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
+                        img.Save(NT.PercorsoTemp & p, Imaging.ImageFormat.Jpeg)
                     Catch ex As Exception
                         MsgBox(ex.Message, vbExclamation + vbOKOnly, NT.NomeProgramma)
                         Exit Sub

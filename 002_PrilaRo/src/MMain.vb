@@ -22,11 +22,11 @@ Module MMain
         'imposto i percorsi
         '==================================================
         Dim Dir As New IO.FileInfo(System.Reflection.Assembly.GetExecutingAssembly.Location)
-        ' Ends with a backslash, so the database path below appends "Data\data.mdb" directly.
-        NT.PercorsoProgramma = Dir.DirectoryName & "\"
-        NT.PercorsoTemp = Dir.DirectoryName & "\" & "temp"
-        NT.PercorsoTempUpdate = Dir.DirectoryName & "\" & "tempupdate"
-        NT.PercorsoCataloghi = Dir.DirectoryName & "\" & "cataloghi"
+        ' Ends with the separator, so the database path below appends "Data\data.mdb" directly.
+        NT.PercorsoProgramma = Dir.DirectoryName & IO.Path.DirectorySeparatorChar
+        NT.PercorsoTemp = Dir.DirectoryName & IO.Path.DirectorySeparatorChar & "temp"
+        NT.PercorsoTempUpdate = Dir.DirectoryName & IO.Path.DirectorySeparatorChar & "tempupdate"
+        NT.PercorsoCataloghi = Dir.DirectoryName & IO.Path.DirectorySeparatorChar & "cataloghi"
 
         'recupero la lettera del drive dal percorso del programma
         Dim arr() As String
@@ -43,17 +43,17 @@ Module MMain
         End If
         ' The separator is added only after the folder check, so file names are appended directly
         ' from here on.
-        NT.PercorsoTemp = NT.PercorsoTemp & "\"
+        NT.PercorsoTemp = NT.PercorsoTemp & IO.Path.DirectorySeparatorChar
 
         If Not IO.Directory.Exists(NT.PercorsoTempUpdate) Then
             IO.Directory.CreateDirectory(NT.PercorsoTempUpdate)
         End If
-        NT.PercorsoTempUpdate = NT.PercorsoTempUpdate & "\"
+        NT.PercorsoTempUpdate = NT.PercorsoTempUpdate & IO.Path.DirectorySeparatorChar
 
         If Not IO.Directory.Exists(NT.PercorsoCataloghi) Then
             IO.Directory.CreateDirectory(NT.PercorsoCataloghi)
         End If
-        NT.PercorsoCataloghi = NT.PercorsoCataloghi & "\"
+        NT.PercorsoCataloghi = NT.PercorsoCataloghi & IO.Path.DirectorySeparatorChar
 
 
         '==================================================
