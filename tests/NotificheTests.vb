@@ -53,4 +53,25 @@ Public Class NotificheTests
             End Try
         End Using
     End Sub
+
+    ''' <summary>
+    ''' A notice with a null document is a general one, and one whose dataora is no date takes the time it
+    ''' arrives: both are kept and listed, and the program goes on.
+    ''' </summary>
+    <Fact>
+    Public Sub NoticesWithANullDocumentOrNoDateAreKeptAsGeneralNotices()
+        Using s As New Server
+            File.WriteAllText(s.Dati & "notifiche.json", "[{""id"":5,""dataora"":""20261212080000"",""titolo"":""A"",""testo"":"""",""documento"":null}," &
+                                                         "{""id"":6,""dataora"":""202612"",""titolo"":""B"",""testo"":"""",""documento"":0}]")
+            NuovoDatabase()
+            Avvia()
+            Try
+                Attendi(Function() SuUI(Function() MMain.FM.AccordionControl1.Elements.Sum(Function(g) g.Elements.Count)) = 2, 30)
+                Assert.Equal(2L, Valore("SELECT COUNT(*) FROM notifiche WHERE documento=0"))
+                Assert.Equal(Today, CDate(Valore("SELECT dataora FROM notifiche WHERE idserver=6")).Date)
+            Finally
+                Chiudi()
+            End Try
+        End Using
+    End Sub
 End Class

@@ -913,21 +913,26 @@ Public Class FMain
                 Dim data As Date
                 ' dataora is read by position: characters 1-4 are the year, 5-6 the month, 7-8 the
                 ' day, 9-10 the hour, 11-12 the minute and 13-14 the second. It is then rewritten
-                ' as yyyy-MM-dd HH:mm:ss for the SQL text.
-                data = New Date(Val(Mid(NDT, 1, 4)), Val(Mid(NDT, 5, 2)), Val(Mid(NDT, 7, 2)), Val(Mid(NDT, 9, 2)), Val(Mid(NDT, 11, 2)), Val(Mid(NDT, 13, 2)))
+                ' as yyyy-MM-dd HH:mm:ss for the SQL text. A dataora that is no date takes the time
+                ' the notice arrives.
+                Try
+                    data = New Date(Val(Mid(NDT, 1, 4)), Val(Mid(NDT, 5, 2)), Val(Mid(NDT, 7, 2)), Val(Mid(NDT, 9, 2)), Val(Mid(NDT, 11, 2)), Val(Mid(NDT, 13, 2)))
+                Catch ex As Exception
+                    data = Now
+                End Try
                 Dim DTpronticome As String = Format(data, "yyyy-MM-dd HH:mm:ss")
 
-                Dim sql As String = "INSERT into notifiche (tid,tidnotifica,[idserver],dataora,titolo,testo,documento,documento_rev_label,documento_nome,nuova) VALUES(" & NumeroSql(notifica("tid_documento")) & "," & NumeroSql(notifica("tid_notifica")) & "," & NumeroSql(notifica("id")) & ",'" & DTpronticome & "','" & NT.CONVAP(notifica("titolo").ToString) & "','" & NT.CONVAP(notifica("testo").ToString) & "'," & NumeroSql(notifica("documento")) & ",'" & NT.CONVAP(notifica("documento_rev_label").ToString) & "','" & NT.CONVAP(notifica("documento_nome").ToString) & "',1)"
+                Dim sql As String = "INSERT into notifiche (tid,tidnotifica,[idserver],dataora,titolo,testo,documento,documento_rev_label,documento_nome,nuova) VALUES(" & NumeroSql(notifica("tid_documento")) & "," & NumeroSql(notifica("tid_notifica")) & "," & NumeroSql(notifica("id")) & ",'" & DTpronticome & "','" & NT.CONVAP(notifica("titolo").ToString) & "','" & NT.CONVAP(notifica("testo").ToString) & "'," & Val(notifica("documento").ToString) & ",'" & NT.CONVAP(notifica("documento_rev_label").ToString) & "','" & NT.CONVAP(notifica("documento_nome").ToString) & "',1)"
                 If NT.EseguiSQL(sql, Errore) = False Then
 
                 End If
             End If
 
-            Dim DocCod As Integer = notifica("documento")
+            Dim DocCod As Integer = Val(notifica("documento").ToString)
             ' A documento above 0 ties the notice to a catalog. If the catalog is not stored
             ' locally it counts as new; if it is stored it counts as updated, and its badge is set
-            ' in the table and on the first matching tile. A documento of 0 is a general notice
-            ' and can only lead to the alert popup.
+            ' in the table and on the first matching tile. A documento of 0 (or null) is a general
+            ' notice and can only lead to the alert popup.
             If DocCod > 0 Then
                 Dim documenti_tid As Double = notifica("tid_documento")
                 Dim dti As DataTable = NT.Tabella("SELECT idserver,tid from documenti WHERE idserver=" & DocCod)
@@ -939,17 +944,20 @@ Public Class FMain
                     ForzaAggiornamento = True
                     NT.EseguiSQL("UPDATE documenti SET badge=1 WHERE idserver=" & DocCod, Errore)
                     Dim esci As Boolean = False
-                    For Each s As CStriscia In ElencoStriscie
+                    ' The tiles are walked on the UI thread, where CaricaDati rebuilds them.
+                    Invoke(New MethodInvoker(Sub()
+                               For Each s As CStriscia In ElencoStriscie
 
-                        For Each c As CCatalogo In s.ElencoCatalogi
-                            If c.IdServer = DocCod Then
-                                c.Badge = True
-                                esci = True
-                                Exit For
-                            End If
-                        Next
-                        If esci Then Exit For
-                    Next
+                                   For Each c As CCatalogo In s.ElencoCatalogi
+                                       If c.IdServer = DocCod Then
+                                           c.Badge = True
+                                           esci = True
+                                           Exit For
+                                       End If
+                                   Next
+                                   If esci Then Exit For
+                               Next
+                           End Sub))
                 End If
             Else
                 daAggiornare = True
