@@ -16,17 +16,19 @@ Public Class PagineTests
         NuovoDatabase()
         Avvia()
         File.Copy(S.Dati & "cucine-moderne.pdf", MMain.NT.PercorsoCataloghi & "101.pdf", True)
-        For Each campo As String In {"immagine", "immaginepr"}
-            Using b As New Bitmap(141, 200), g As Graphics = Graphics.FromImage(b), ms As New MemoryStream
-                g.Clear(Color.Beige)
-                If campo = "immaginepr" Then g.FillRectangle(Brushes.Red, b.Width - 26, 2, 24, 24)
-                b.Save(ms, Imaging.ImageFormat.Jpeg)
-                ' A blob literal: the OleDb type names are ambiguous here.
-                SuUI(Sub() MMain.NT.EseguiSQL("UPDATE pagine SET " & campo & "=X'" & BitConverter.ToString(ms.ToArray).Replace("-", "") & "' WHERE idserver=101", MMain.Errore))
-            End Using
-        Next
+        SuUI(Sub() MMain.NT.EseguiSQL("UPDATE pagine SET immagine=" & Immagine(141, 200, False) & ",immaginepr=" & Immagine(141, 200, True) & " WHERE idserver=101", MMain.Errore))
         SuUI(Sub() MMain.FM.IdCatalogoAttuale = 101)
     End Sub
+
+    ''' <summary>A page image as a blob literal (the OleDb type names are ambiguous here), with or without the X.</summary>
+    Private Shared Function Immagine(larghezza As Integer, altezza As Integer, x As Boolean) As String
+        Using b As New Bitmap(larghezza, altezza), g As Graphics = Graphics.FromImage(b), ms As New MemoryStream
+            g.Clear(Color.Beige)
+            If x Then g.FillRectangle(Brushes.Red, b.Width - 26, 2, 24, 24)
+            b.Save(ms, Imaging.ImageFormat.Jpeg)
+            Return "X'" & BitConverter.ToString(ms.ToArray).Replace("-", "") & "'"
+        End Using
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         ' FMain's drop-downs are left to the finalizer; left to the end of the run, Mono fails to free
@@ -150,5 +152,11 @@ Public Class PagineTests
         Assert.Empty(Schede(pref.LayoutView1))
         Assert.True(SuUI(Function() pref.Contenitore.Visible))
         Assert.Equal(1, Pagina())
+
+        ' A page wider than its card: the X is found at the corner of the picture, in the card's middle.
+        SuUI(Sub() MMain.NT.EseguiSQL("UPDATE pagine SET preferita=1,immaginepr=" & Immagine(400, 141, True) & " WHERE idserver=101 AND npagina=3", MMain.Errore))
+        SuUI(Sub() pref.CaricaDati())
+        Clic(pref.GridControl1, Rosso(pref.GridControl1))
+        Assert.Equal(0L, Valore("SELECT preferita FROM pagine WHERE idserver=101 AND npagina=3"))
     End Sub
 End Class

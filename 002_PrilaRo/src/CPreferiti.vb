@@ -45,6 +45,8 @@ Public Class CPreferiti
 
             Dim test As Single = (info.HitField.Bounds.Width - 30) / (info.HitField.Bounds.Height - 30)
             Dim myornatio As Single = img.Width / img.Height
+            img.Dispose()
+            ms.Dispose()
 
             Dim w, h As Single
             Dim x2, y2 As Integer
@@ -62,8 +64,8 @@ Public Class CPreferiti
                 'ORIZZONTALE
                 w = info.HitField.Bounds.Width - 30
                 h = CInt(w / myornatio)
-                x2 = info.HitField.Bounds.Width + 15
-                y2 = (info.HitField.Bounds.Height - 30) / 2 - h / 2
+                x2 = 15 + w
+                y2 = 15 + (info.HitField.Bounds.Height - 30) / 2 - h / 2
             End If
 
 
