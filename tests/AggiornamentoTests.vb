@@ -38,6 +38,18 @@ Public Class AggiornamentoTests
             Programma(c, 7)
             MMain.NT.ControllaEScaricaAggiornamento()
             Assert.Empty(Directory.GetFiles(c & "tempupdate"))
+
+            ' A package of UPOK alone is installed at once: the version is recorded and tempupdate emptied.
+            Using z As New Ionic.Zip.ZipFile
+                z.AddEntry("upok.ol1", "UPOK 8")
+                z.AddEntry("manifest.txt", "{""PACK"":[{""NF"":""UPOK"",""V"":""8"",""D"":""""}]}")
+                z.Save(s.Dati & "updates/4_8.PK")
+            End Using
+            MMain.NT.ControllaEScaricaAggiornamento()
+            Assert.Equal("UPOK 8", File.ReadAllText(c & "UPOK.exe"))
+            Assert.Equal("8", File.ReadAllText(c & "VERS.TXT"))
+            Assert.Empty(Directory.GetFiles(c & "tempupdate"))
+            Assert.False(MMain.NT.PresenzaAggiornamentiEXE)
         End Using
         Directory.Delete(c, True)
     End Sub

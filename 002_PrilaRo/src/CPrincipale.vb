@@ -141,6 +141,10 @@ Public Class CPrincipale
 
                 'Lo unzippo!
                 Using zipall As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(PercorsoTempUpdate & NomeFile.NomeFile & ".PK") 'percorso nella cartella temp evidentemente così da non sporcare tutto!
+                    'ogni file del pacchetto deve restare dentro tempupdate, se no niente aggiornamento
+                    For Each voce As Ionic.Zip.ZipEntry In zipall
+                        If Not IO.Path.GetFullPath(PercorsoTempUpdate & voce.FileName).StartsWith(IO.Path.GetFullPath(PercorsoTempUpdate)) Then Exit Sub
+                    Next
                     zipall.ExtractAll(PercorsoTempUpdate)
                 End Using
 
@@ -155,7 +159,7 @@ Public Class CPrincipale
                     Dim trovato As Boolean = False
                     Dim elencoTMP() As String = IO.Directory.GetFiles(PercorsoTempUpdate)
                     For Each elemento As String In elencoTMP
-                        If UCase(elemento) <> "MANIFEST.TXT" And UCase(elemento) <> versionemax.ToString & ".TXT" Then
+                        If UCase(IO.Path.GetFileName(elemento)) <> "MANIFEST.TXT" And UCase(IO.Path.GetFileName(elemento)) <> "VERS_" & versionemax.ToString & ".TXT" Then
                             trovato = True
                             Exit For
                         End If
