@@ -53,21 +53,36 @@ Public Class CatalogoTests
               End Sub)
     End Sub
 
+    ''' <summary>The text of the message box the program shows, which is then closed.</summary>
+    Private Shared Function Messaggio() As String
+        Dim m As Form = Nothing
+        Attendi(Function()
+                    m = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name.Contains("MessageBox"))
+                    Return m IsNot Nothing
+                End Function, 30)
+        Messaggio = m.GetType().GetField("msgbox_text", Privato).GetValue(m)
+        m.BeginInvoke(Sub() m.Close())
+    End Function
+
     <Fact>
-    Public Sub AnUnreadablePdfIsRemovedWithBreakcat()
+    Public Sub AnUnreadableOrUndownloadablePdfIsRemovedAndTold()
         SulCampione(Sub(s)
                   Dim pdf As String = MMain.NT.PercorsoCataloghi & "101.pdf"
                   File.WriteAllText(pdf, "non un pdf")
                   MMain.FM.BeginInvoke(Sub() MMain.FM.IdCatalogoAttuale = 101)
-                  Dim messaggio As Form = Nothing
-                  Attendi(Function()
-                              messaggio = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name.Contains("MessageBox"))
-                              Return messaggio IsNot Nothing
-                          End Function, 30)
-                  Assert.Equal(MMain.NT.TR("BREAKCAT"), messaggio.GetType().GetField("msgbox_text", Privato).GetValue(messaggio))
-                  messaggio.BeginInvoke(Sub() messaggio.Close())
+                  Assert.Equal(MMain.NT.TR("BREAKCAT"), Messaggio())
                   Assert.False(File.Exists(pdf))
                   Assert.Equal(0, SuUI(Function() MMain.FM.IdCatalogoAttuale))
+
+                  ' A catalogue the server doesn't have: nothing is kept, its place is freed and the tile is still to download.
+                  Dim ct As CCatalogo = Tessera(102)
+                  SuUI(Sub()
+                           ct.LinkCatalogo = "http://pdfapp.example/files/manca.pdf"
+                           ct.ProcediAScarico()
+                       End Sub)
+                  Assert.Equal(MMain.NT.TR("NOINTERNET"), Messaggio())
+                  Assert.False(File.Exists(MMain.NT.PercorsoCataloghi & "102.pdf"))
+                  Assert.True(SuUI(Function() MMain.FM.InScarico.Count = 0 AndAlso Not ct.GaugeControl1.Visible AndAlso ct.DaScaricare))
               End Sub)
     End Sub
 End Class

@@ -250,6 +250,9 @@ Public Class CCatalogo
             w.DownloadFileAsync(New Uri(_LinkCatalogo), NT.PercorsoCataloghi & IdServer & ".pdf")
         Catch ex As Exception
             Scarico = False
+            ' A download that can't start gives its place to the next one, with nothing to open.
+            BloccaApertura = True
+            NascondiGauge()
         End Try
 
     End Sub
@@ -259,6 +262,7 @@ Public Class CCatalogo
         LabelComponent1.Text = e.ProgressPercentage & "%"
     End Sub
     Private Sub GeneraImmaginiCatalogo()
+        Dim myDoc As DevExpress.XtraPdfViewer.PdfViewer = Nothing
         Try
             LabelComponent1.Text = "-"
             LabelComponent2.Text = NT.TR("SAVECAT")
@@ -279,7 +283,7 @@ Public Class CCatalogo
                 Scarico = False
                 Exit Sub
             End If
-            Dim myDoc As New DevExpress.XtraPdfViewer.PdfViewer()
+            myDoc = New DevExpress.XtraPdfViewer.PdfViewer()
 
             myDoc.LoadDocument(NT.PercorsoCataloghi & IdServer & ".pdf")
 
@@ -310,18 +314,23 @@ Public Class CCatalogo
                 Dim cmdi As New Data.OleDb.OleDbCommand(sqli, NT.CN)
                 Dim mst As New System.IO.MemoryStream
                 myImg.Save(mst, System.Drawing.Imaging.ImageFormat.Jpeg)
-                Dim arrImage As Byte() = mst.GetBuffer()
+                Dim arrImage As Byte() = mst.ToArray()
                 Dim paramimg As New OleDb.OleDbParameter("@immagine", SqlDbType.Image)
                 paramimg.Value = arrImage
 
                 Dim msti As New System.IO.MemoryStream
                 imgpr.Save(msti, System.Drawing.Imaging.ImageFormat.Jpeg)
-                Dim arrImagepr As Byte() = msti.GetBuffer()
+                Dim arrImagepr As Byte() = msti.ToArray()
                 Dim paramimgpr As New OleDb.OleDbParameter("@immaginepr", SqlDbType.Image)
                 paramimgpr.Value = arrImagepr
                 cmdi.Parameters.Add(paramimg)
                 cmdi.Parameters.Add(paramimgpr)
                 cmdi.ExecuteNonQuery()
+                cmdi.Dispose()
+                mst.Dispose()
+                msti.Dispose()
+                myImg.Dispose()
+                imgpr.Dispose()
 
 
 
@@ -337,6 +346,7 @@ Public Class CCatalogo
             Scarico = False
             _Scaricato = True
         Catch ex As Exception
+            If Not IsNothing(myDoc) Then myDoc.Dispose()
             Scarico = False
             NascondiGauge()
             _Scaricato = False
@@ -392,6 +402,17 @@ Public Class CCatalogo
 
     Private Sub w_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles w.DownloadFileCompleted
         Try
+            ' A download that failed or was cancelled leaves nothing to extract: what it wrote is
+            ' removed and the tile is to be downloaded again; a failure is told.
+            If e.Cancelled Or Not IsNothing(e.Error) Then
+                If File.Exists(NT.PercorsoCataloghi & IdServer & ".pdf") Then File.Delete(NT.PercorsoCataloghi & IdServer & ".pdf")
+                Scarico = False
+                BloccaApertura = True
+                NascondiGauge()
+                DaScaricare = True
+                If Not e.Cancelled Then MsgBox(NT.TR("NOINTERNET"), vbExclamation)
+                Exit Sub
+            End If
             NT.SalvaLog("Terminato scarico catalogo " & Nome & "(" & Revlabel & ")", 2, CInt(_IdServer), Errore)
 
             trd = New Threading.Thread(AddressOf GeneraImmaginiCatalogo)
