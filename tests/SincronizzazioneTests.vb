@@ -36,6 +36,8 @@ Public Class SincronizzazioneTests
                 Assert.False(File.Exists(MMain.NT.PercorsoCataloghi & "201.pdf"))
                 Assert.Contains("Apro il programma", File.ReadAllText(s.Dati & "eventi.jsonl"))
                 Assert.Equal(0L, Valore("SELECT COUNT(*) FROM eventi"))
+                ' A thumbnail the server doesn't have is not stored, and says so.
+                Assert.False(SuUI(Function() MMain.NT.ScaricaPDF(101, "http://pdfapp.example/files/manca.png", MMain.Errore)))
                     End Sub)
     End Sub
 

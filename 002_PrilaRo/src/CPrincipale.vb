@@ -513,6 +513,7 @@ Public Class CPrincipale
         Catch ex As Exception
             errore.CodiceErrore = "111"
             errore.MessaggioErrore = ex.Message
+            Return False
         End Try
         Return True
     End Function
@@ -755,7 +756,7 @@ Public Class CPrincipale
 
             Dim cmd As OleDbCommand = CN.CreateCommand
             cmd.CommandText = StringaSQL
-            Dim RecAffected As Integer = cmd.ExecuteReader.RecordsAffected
+            Dim RecAffected As Integer = cmd.ExecuteNonQuery()
 
         Catch ex As Exception
 

@@ -77,20 +77,8 @@ Namespace Global.System.Data.OleDb
             End SyncLock
         End Function
 
-        ' Runs the statement to its end, so no SQLite statement stays open: the program reads only
-        ' RecordsAffected and never closes this reader.
-        Public Function ExecuteReader() As OleDbDataReader
-            Return New OleDbDataReader(ExecuteNonQuery())
-        End Function
-    End Class
-
-    ' What the program reads of a statement run through ExecuteReader: the count of rows an INSERT,
-    ' UPDATE or DELETE changed.
-    Public Class OleDbDataReader
-        Public ReadOnly Property RecordsAffected As Integer
-
-        Friend Sub New(affected As Integer)
-            RecordsAffected = affected
+        ' Each call above builds and frees its own SQLite command, so nothing is left to release.
+        Public Sub Dispose()
         End Sub
     End Class
 
