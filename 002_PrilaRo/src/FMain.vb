@@ -344,6 +344,7 @@ Public Class FMain
                         ' the saved page is at most 1024 px on its longer side.
                         img = PdfViewer1.CreateBitmap(PdfViewer1.CurrentPageNumber, 1024)
                         img.Save(NT.PercorsoTemp & p, Imaging.ImageFormat.Jpeg)
+                        img.Dispose()
                     Catch exx As Exception
                         MsgBox(exx.Message, vbExclamation + vbOKOnly, NT.NomeProgramma)
                         Exit Sub
@@ -405,6 +406,7 @@ Public Class FMain
                         Dim img As System.Drawing.Image
                         img = PdfViewer1.CreateBitmap(PdfViewer1.CurrentPageNumber, 1024)
                         img.Save(NT.PercorsoTemp & p, Imaging.ImageFormat.Jpeg)
+                        img.Dispose()
                     Catch ex As Exception
                         MsgBox(ex.Message, vbExclamation + vbOKOnly, NT.NomeProgramma)
                         Exit Sub
