@@ -94,13 +94,13 @@ Module MMain
             Dim ARRFD As String() = IO.Directory.GetFiles(PercorsoTEMPUPDATE, "*.ol2")
             For Each FileOL As String In ARRFD
                 Dim PercorsoFile As DatPercorsoFile = SmontaPercorso(FileOL)
-                If IO.File.Exists(PercorsoProgramma & PercorsoFile.NomeFile & ".dll") Then
-                    IO.File.Delete(PercorsoProgramma & PercorsoFile.NomeFile & ".dll")
-                End If
+                ' The copy writes over the old library, so one that can't be made leaves it in place;
+                ' its error is shown.
                 Try
-                    IO.File.Copy(PercorsoTEMPUPDATE & PercorsoFile.NomeFile & ".ol2", PercorsoProgramma & PercorsoFile.NomeFile & ".dll")
+                    IO.File.Copy(PercorsoTEMPUPDATE & PercorsoFile.NomeFile & ".ol2", PercorsoProgramma & PercorsoFile.NomeFile & ".dll", True)
                     IO.File.Delete(PercorsoTEMPUPDATE & PercorsoFile.NomeFile & ".ol2")
                 Catch ex As Exception
+                    MsgBox(ex.Message, vbExclamation)
                 End Try
             Next
 
