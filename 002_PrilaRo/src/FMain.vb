@@ -909,6 +909,7 @@ Public Class FMain
             ' A notice whose server id is already stored is not inserted again. Its document is
             ' still checked below, so a repeated notice can set the badge and force a reload
             ' again.
+            Dim DocCod As Integer = Val(notifica("documento").ToString)
             Dim dt As DataTable = NT.Tabella("SELECT idserver FROM notifiche WHERE idserver=" & CInt(notifica("id")))
             If dt.Rows.Count = 0 Then
                 Dim NDT As String = notifica("dataora").ToString
@@ -924,13 +925,12 @@ Public Class FMain
                 End Try
                 Dim DTpronticome As String = Format(data, "yyyy-MM-dd HH:mm:ss")
 
-                Dim sql As String = "INSERT into notifiche (tid,tidnotifica,[idserver],dataora,titolo,testo,documento,documento_rev_label,documento_nome,nuova) VALUES(" & NumeroSql(notifica("tid_documento")) & "," & NumeroSql(notifica("tid_notifica")) & "," & NumeroSql(notifica("id")) & ",'" & DTpronticome & "','" & NT.CONVAP(notifica("titolo").ToString) & "','" & NT.CONVAP(notifica("testo").ToString) & "'," & Val(notifica("documento").ToString) & ",'" & NT.CONVAP(notifica("documento_rev_label").ToString) & "','" & NT.CONVAP(notifica("documento_nome").ToString) & "',1)"
+                Dim sql As String = "INSERT into notifiche (tid,tidnotifica,[idserver],dataora,titolo,testo,documento,documento_rev_label,documento_nome,nuova) VALUES(" & NumeroSql(notifica("tid_documento")) & "," & NumeroSql(notifica("tid_notifica")) & "," & NumeroSql(notifica("id")) & ",'" & DTpronticome & "','" & NT.CONVAP(notifica("titolo").ToString) & "','" & NT.CONVAP(notifica("testo").ToString) & "'," & DocCod & ",'" & NT.CONVAP(notifica("documento_rev_label").ToString) & "','" & NT.CONVAP(notifica("documento_nome").ToString) & "',1)"
                 If NT.EseguiSQL(sql, Errore) = False Then
 
                 End If
             End If
 
-            Dim DocCod As Integer = Val(notifica("documento").ToString)
             ' A documento above 0 ties the notice to a catalog. If the catalog is not stored
             ' locally it counts as new; if it is stored it counts as updated, and its badge is set
             ' in the table and on the first matching tile. A documento of 0 (or null) is a general
