@@ -14,7 +14,7 @@ Public Module Programma
         Directory.CreateDirectory(Cartella & "Data")
         File.Delete(Cartella & "Data/data.mdb")
         Esegui("python3", "-c ""import sqlite3,sys; c=sqlite3.connect(sys.argv[1]); c.executescript(open(sys.argv[2]).read()); c.commit()"" " &
-               Cartella & "Data/data.mdb " & Radice & "002_PrilaRo/src/Data/schema.sql")
+               Cartella & "Data/data.mdb " & Radice & "PrilaRo/src/Data/schema.sql")
     End Sub
 
     Public Sub Esegui(programma As String, argomenti As String)
