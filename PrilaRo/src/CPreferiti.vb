@@ -34,7 +34,6 @@ Public Class CPreferiti
         Dim info As LayoutViewHitInfo = view.CalcHitInfo(pt)
 
         If info.InFieldValue = True Then
-            Dim column As DevExpress.XtraGrid.Columns.LayoutViewColumn = info.Column
             Dim dr As DataRow = view.GetDataRow(info.RowHandle)
             Dim u() As Byte
             ' These are the same image bytes the card shows; they are decoded only to get the
@@ -43,8 +42,8 @@ Public Class CPreferiti
             Dim ms As New System.IO.MemoryStream(u)
             Dim img As Image = New Bitmap(ms)
 
-            Dim test As Single = (info.HitField.Bounds.Width - 30) / (info.HitField.Bounds.Height - 30)
-            Dim myornatio As Single = img.Width / img.Height
+            Dim RapportoCampo As Single = (info.HitField.Bounds.Width - 30) / (info.HitField.Bounds.Height - 30)
+            Dim RapportoImmagine As Single = img.Width / img.Height
             img.Dispose()
             ms.Dispose()
 
@@ -52,18 +51,18 @@ Public Class CPreferiti
             Dim x2, y2 As Integer
             w = 0
             h = 0
-            If myornatio < test Then
+            If RapportoImmagine < RapportoCampo Then
                 'VERTICALE
                 h = info.HitField.Bounds.Height - 30
                 ' Example: for a 260 by 200 field and a 400 by 300 image, the ratio is 1.33, so h
                 ' = 170, w = 227, x2 = 242 and y2 = 15.
-                w = CInt(h * myornatio)
+                w = CInt(h * RapportoImmagine)
                 x2 = 15 + w
                 y2 = 15
             Else
                 'ORIZZONTALE
                 w = info.HitField.Bounds.Width - 30
-                h = CInt(w / myornatio)
+                h = CInt(w / RapportoImmagine)
                 x2 = 15 + w
                 y2 = 15 + (info.HitField.Bounds.Height - 30) / 2 - h / 2
             End If

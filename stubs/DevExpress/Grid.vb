@@ -171,7 +171,6 @@ Namespace DevExpress.XtraGrid.Views.Layout
                     info.InFieldValue = True
                     info.RowHandle = i
                     info.HitRect = r
-                    info.Column = Columns(0)
                     info.HitField = Columns(0).LayoutViewField
                     info.HitField.Bounds = New Rectangle(Point.Empty, r.Size)
                     Exit For
@@ -193,7 +192,6 @@ Namespace DevExpress.XtraGrid.Views.Layout.ViewInfo
         Public Property InCard As Boolean
         Public Property InFieldValue As Boolean
         Public Property RowHandle As Integer = -1
-        Public Property Column As Columns.LayoutViewColumn
         Public Property HitField As LayoutViewField
         Public Property HitPoint As Point
         Public Property HitRect As Rectangle
