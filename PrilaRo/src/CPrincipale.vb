@@ -332,10 +332,10 @@ Public Class CPrincipale
                     For Each rigadoc As DataRow In DTDocumenti.Rows
                         If Not rigadoc.RowState = DataRowState.Deleted Then
                             If rigadoc("idserver") = CInt(documento("id")) Then
-                                Dim Baggio As String = "0"
+                                Dim ValoreBadge As String = "0"
                                 Dim DTNotifica As DataTable = Tabella("SELECT documento FROM notifiche where documento=" & CInt(documento("id")))
                                 If DTNotifica.Rows.Count > 0 Then
-                                    Baggio = "1"
+                                    ValoreBadge = "1"
                                     If CataloghiAggiornati.Contains(CInt(documento("id"))) = False Then
                                         CataloghiAggiornati.Add(CInt(documento("id")))
                                     End If
@@ -344,14 +344,14 @@ Public Class CPrincipale
                                 DocPresente = True
                                 If rigadoc("tid") <> CDbl(documento("tid")) Then
                                     'eseguo update con la versione nuova
-                                    sql = "UPDATE documenti SET ordid=" & CInt(documento("ord_id")) & ",tid=" & CDbl(documento("tid")) & ",revlabel='" & CONVAP(documento("rev_label").ToString) & "',nome='" & CONVAP(documento("nome").ToString) & "',badge=" & Baggio & ",idcategoria=" & CInt(blocco("id")) & " WHERE idserver=" & rigadoc("idserver")
+                                    sql = "UPDATE documenti SET ordid=" & CInt(documento("ord_id")) & ",tid=" & CDbl(documento("tid")) & ",revlabel='" & CONVAP(documento("rev_label").ToString) & "',nome='" & CONVAP(documento("nome").ToString) & "',badge=" & ValoreBadge & ",idcategoria=" & CInt(blocco("id")) & " WHERE idserver=" & rigadoc("idserver")
                                     If Not EseguiSQL(sql, errore) Then
                                         Return False
                                     End If
                                 End If
                                 If rigadoc("filetid") <> CDbl(documento("file_tid")) Then
                                     'eseguo update con le nuove info
-                                    sql = "UPDATE documenti SET filethumb=NULL,filetid=" & CDbl(documento("file_tid")) & ",linkfile='" & CONVAP(documento("file").ToString) & "',linkfilethumb='" & CONVAP(CStr(documento("file_thumb"))) & "',badge=" & Baggio & " WHERE idserver=" & rigadoc("idserver")
+                                    sql = "UPDATE documenti SET filethumb=NULL,filetid=" & CDbl(documento("file_tid")) & ",linkfile='" & CONVAP(documento("file").ToString) & "',linkfilethumb='" & CONVAP(CStr(documento("file_thumb"))) & "',badge=" & ValoreBadge & " WHERE idserver=" & rigadoc("idserver")
                                     If Not EseguiSQL(sql, errore) Then
                                         Return False
                                     End If
@@ -377,13 +377,13 @@ Public Class CPrincipale
                     Next
                     If DocPresente = False Then
                         'eseguo insert ecc ecc
-                        Dim Baggio As String = "0"
+                        Dim ValoreBadge As String = "0"
                         Dim DTNotifica As DataTable = Tabella("SELECT documento FROM notifiche where documento=" & CInt(documento("id")))
                         If DTNotifica.Rows.Count > 0 Then
-                            Baggio = "1"
+                            ValoreBadge = "1"
                         End If
 
-                        sql = "INSERT INTO documenti(idserver,ordid,tid,revlabel,nome,linkfile,linkfilethumb,filetid,idcategoria,badge) VALUES (" & CInt(documento("id")) & "," & CInt(documento("ord_id")) & "," & CDbl(documento("tid")) & ",'" & CONVAP(documento("rev_label").ToString) & "','" & CONVAP(documento("nome").ToString) & "','" & CONVAP(documento("file").ToString) & "','" & CONVAP(documento("file_thumb").ToString) & "'," & CDbl(documento("file_tid")) & "," & CInt(blocco("id")) & "," & Baggio & ")"
+                        sql = "INSERT INTO documenti(idserver,ordid,tid,revlabel,nome,linkfile,linkfilethumb,filetid,idcategoria,badge) VALUES (" & CInt(documento("id")) & "," & CInt(documento("ord_id")) & "," & CDbl(documento("tid")) & ",'" & CONVAP(documento("rev_label").ToString) & "','" & CONVAP(documento("nome").ToString) & "','" & CONVAP(documento("file").ToString) & "','" & CONVAP(documento("file_thumb").ToString) & "'," & CDbl(documento("file_tid")) & "," & CInt(blocco("id")) & "," & ValoreBadge & ")"
                         If Not EseguiSQL(sql, errore) Then
                             Return False
                         End If
@@ -640,9 +640,9 @@ Public Class CPrincipale
         Dim MidChar As String
         Dim i As Integer
 
-        Dim terminator As Integer = Len(NomeFile)
+        Dim Lunghezza As Integer = Len(NomeFile)
 
-        For i = terminator To 1 Step -1
+        For i = Lunghezza To 1 Step -1
             MidChar = Mid(NomeFile, i, 1)
             If MidChar = "\" Or MidChar = "/" Then
                 Exit For
@@ -652,9 +652,9 @@ Public Class CPrincipale
         AppoggioFile(1) = Mid(NomeFile, i + 1)
         AppoggioFile(2) = Left(NomeFile, i)
 
-        terminator = Len(AppoggioFile(1))
+        Lunghezza = Len(AppoggioFile(1))
 
-        For i = terminator To 1 Step -1
+        For i = Lunghezza To 1 Step -1
             MidChar = Mid(AppoggioFile(1), i, 1)
             If MidChar = "." Then
                 Exit For
@@ -756,7 +756,7 @@ Public Class CPrincipale
 
             Dim cmd As OleDbCommand = CN.CreateCommand
             cmd.CommandText = StringaSQL
-            Dim RecAffected As Integer = cmd.ExecuteNonQuery()
+            cmd.ExecuteNonQuery()
 
         Catch ex As Exception
 

@@ -64,9 +64,9 @@ Module MMain
             End If
             PercorsoTEMPUPDATE = PercorsoTEMPUPDATE & IO.Path.DirectorySeparatorChar
 
-            Dim FTXT As String() = IO.Directory.GetFiles(PercorsoProgramma, "*.exe")
+            Dim FEXE As String() = IO.Directory.GetFiles(PercorsoProgramma, "*.exe")
             Dim DES As String = ""
-            For Each FileOL As String In FTXT
+            For Each FileOL As String In FEXE
                 Dim PercorsoFile As DatPercorsoFile = SmontaPercorso(FileOL)
                 If UCase(PercorsoFile.NomeFileCompleto) = "UPOK.EXE" Then Continue For
                 If IO.File.Exists(PercorsoTEMPUPDATE & PercorsoFile.NomeFile & ".ol1") Then
@@ -108,8 +108,8 @@ Module MMain
                 If IO.File.Exists(PercorsoTEMPUPDATE & DES & ".ol1") And IO.File.Exists(PercorsoTEMPUPDATE & "manifest.txt") Then
                     If IO.File.Exists(PercorsoProgramma & "DESCUPDATE.TXT") Then IO.File.Delete(PercorsoProgramma & "DESCUPDATE.TXT")
                     Dim myJsonString As String = File.ReadAllText(PercorsoTEMPUPDATE & "manifest.txt")
-                    Dim myJObject As Dictionary(Of String, Object) = JsonConvert.DeserializeObject(Of Dictionary(Of String, Object))(myJsonString)
-                    For Each x As Newtonsoft.Json.Linq.JObject In myJObject.Item("PACK")
+                    Dim Manifest As Dictionary(Of String, Object) = JsonConvert.DeserializeObject(Of Dictionary(Of String, Object))(myJsonString)
+                    For Each x As Newtonsoft.Json.Linq.JObject In Manifest.Item("PACK")
                         If UCase(x.Item("NF").ToString() & ".EXE") = UCase(DES) & ".EXE" Then
                             Versione = x.Item("V").ToString()
                             Descrizione = x.Item("D").ToString()
