@@ -105,7 +105,7 @@ Public Class CStriscia
                         cat1.PictureBox1.Image = Nothing
                         cat1.BackColor = Color.Black
                         cat1.Rateo = 1.41
-                        cat1.Width = cat1.Height / 1.41
+                        cat1.Width = cat1.Height / cat1.Rateo
                     End If
                     cat1.Etichetta.Width = cat1.Width
                     cat1.Etichetta.Visible = True
@@ -209,14 +209,15 @@ Public Class CStriscia
         End If
 
         For Each it As Object() In Cataloghi
-            DirectCast(it(0), CCatalogo).Visible = True
-            DirectCast(it(0), CCatalogo).Etichetta.Visible = True
-            DirectCast(it(0), CCatalogo).Left = it(1)
-            DirectCast(it(0), CCatalogo).Height = it(2)
-            DirectCast(it(0), CCatalogo).Width = it(3)
-            DirectCast(it(0), CCatalogo).Etichetta.Left = DirectCast(it(0), CCatalogo).Left
-            DirectCast(it(0), CCatalogo).Etichetta.Top = DirectCast(it(0), CCatalogo).Top + DirectCast(it(0), CCatalogo).Height + 2
-            DirectCast(it(0), CCatalogo).Etichetta.Width = DirectCast(it(0), CCatalogo).Width
+            Dim cat As CCatalogo = it(0)
+            cat.Visible = True
+            cat.Etichetta.Visible = True
+            cat.Left = it(1)
+            cat.Height = it(2)
+            cat.Width = it(3)
+            cat.Etichetta.Left = cat.Left
+            cat.Etichetta.Top = cat.Top + cat.Height + 2
+            cat.Etichetta.Width = cat.Width
         Next
 
         CONTENITORE.Visible = True
