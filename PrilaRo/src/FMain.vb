@@ -71,7 +71,7 @@ Public Class FMain
             dt = NT.Tabella("SELECT nome,revlabel,linkfile FROM documenti WHERE idserver=" & _IdCatalogoAttuale)
 
             If dt.Rows.Count > 0 Then
-                ' The caption starts with "| ", and the export names built at 994 and 1049 depend
+                ' The caption starts with "| ", and the export names built in PremoBottonePOP depend
                 ' on that prefix.
                 NavButton12.Caption = "| " & dt.Rows(0)("nome")
             Else
@@ -86,7 +86,7 @@ Public Class FMain
                 PdfViewer1.LoadDocument(NT.PercorsoCataloghi & IdCatalogoAttuale & ".pdf")
             Catch EX As Exception
                 ' The unreadable file is removed, so the next attempt with this id takes the
-                ' missing-file branch at 753 instead of failing to load again.
+                ' missing-file branch above instead of failing to load again.
                 File.Delete(NT.PercorsoCataloghi & IdCatalogoAttuale & ".pdf")
                 _IdCatalogoAttuale = 0
                 MsgBox(NT.TR("BREAKCAT"), vbExclamation + vbOKOnly, NT.NomeProgramma)
@@ -332,8 +332,8 @@ Public Class FMain
                 If dt.Rows.Count > 0 Then
                     ' The export name is the page title, "_PG" and the page number, passed through
                     ' RimpiazzaCaratteriVietati. Mid from position 2 drops the first character,
-                    ' which comes from the "|" prefix set at 762.
-                    Dim p As String = Mid(NT.RimpiazzaCaratteriVietati(RTrim(LTrim(NavButton12.Caption)) & "_PG" & CStr(PdfViewer1.CurrentPageNumber)) & ".jpg", 2)
+                    ' which comes from the "|" prefix set in IdCatalogoAttuale.
+                    Dim p As String = Mid(NT.RimpiazzaCaratteriVietati(RTrim(LTrim(NavButton12.Caption)) & "_PG" & PdfViewer1.CurrentPageNumber) & ".jpg", 2)
                     Try
 
                         ' Any earlier export of the same page in the temp folder is removed first.
@@ -362,11 +362,6 @@ Public Class FMain
 
                     Dim m As String = SD.FileName
 
-                    If m = "" Then Exit Select
-
-                    If SD.FileName = "" Or res <> DialogResult.OK Then
-                        Exit Select
-                    End If
                     Try
                         ' File.Copy without overwrite throws if the target exists, so an existing
                         ' file chosen in the dialog is deleted first.
@@ -398,7 +393,7 @@ Public Class FMain
                     Dim sBody = Replace(NT.CorpoMail, "*P*", NT.TitoloProgramma)
                     sBody = Replace(sBody, "*L*", NT.LinkScaricoProgramma)
                     sBody = Replace(sBody, "*C*", LinkCatalogoAttuale)
-                    Dim p As String = Mid(NT.RimpiazzaCaratteriVietati(RTrim(LTrim(NavButton12.Caption)) & "_PG" & CStr(PdfViewer1.CurrentPageNumber)) & ".jpg", 2)
+                    Dim p As String = Mid(NT.RimpiazzaCaratteriVietati(RTrim(LTrim(NavButton12.Caption)) & "_PG" & PdfViewer1.CurrentPageNumber) & ".jpg", 2)
                     Try
 
                         If File.Exists(NT.PercorsoTemp & p) Then File.Delete(NT.PercorsoTemp & p)
@@ -425,7 +420,6 @@ Public Class FMain
                     NT.Apri(target)
                 End If
             Case "STAMPA"
-                Dim psts As New DevExpress.Pdf.PdfPrinterSettings
                 PdfViewer1.Print()
         End Select
     End Sub
@@ -467,11 +461,11 @@ Public Class FMain
     Private Sub NavButton4_ElementClick(sender As Object, e As NavElementEventArgs) Handles NavButton4.ElementClick
         Dim tendina As ToolStripDropDown
         Dim host As ToolStripControlHost
-        Dim asd As Point
+        Dim PuntoCursore As Point
 
-        asd = TileNavPane1.PointToClient(Cursor.Position)
+        PuntoCursore = TileNavPane1.PointToClient(Cursor.Position)
 
-        Dim hi As TileNavPaneHitInfo = TileNavPane1.ViewInfo.CalcHitInfo(asd)
+        Dim hi As TileNavPaneHitInfo = TileNavPane1.ViewInfo.CalcHitInfo(PuntoCursore)
         If hi.InButton Then
             Dim r As Rectangle = hi.ButtonInfo.Bounds
             tendina = New ToolStripDropDown
@@ -493,10 +487,10 @@ Public Class FMain
     Private Sub NavButton6_ElementClick(sender As Object, e As NavElementEventArgs) Handles NavButton6.ElementClick
         Dim tendina As ToolStripDropDown
         Dim host As ToolStripControlHost
-        Dim asd As Point
-        asd = TileNavPane1.PointToClient(Cursor.Position)
+        Dim PuntoCursore As Point
+        PuntoCursore = TileNavPane1.PointToClient(Cursor.Position)
 
-        Dim hi As TileNavPaneHitInfo = TileNavPane1.ViewInfo.CalcHitInfo(asd)
+        Dim hi As TileNavPaneHitInfo = TileNavPane1.ViewInfo.CalcHitInfo(PuntoCursore)
         If hi.InButton Then
             Dim r As Rectangle = hi.ButtonInfo.Bounds
             tendina = New ToolStripDropDown
@@ -514,10 +508,10 @@ Public Class FMain
     Private Sub NavButton7_ElementClick(sender As Object, e As NavElementEventArgs) Handles NavButton7.ElementClick
 
         Dim r As Rectangle
-        Dim asd As Point
-        asd = TileNavPane1.PointToClient(Cursor.Position)
+        Dim PuntoCursore As Point
+        PuntoCursore = TileNavPane1.PointToClient(Cursor.Position)
 
-        Dim hi As TileNavPaneHitInfo = TileNavPane1.ViewInfo.CalcHitInfo(asd)
+        Dim hi As TileNavPaneHitInfo = TileNavPane1.ViewInfo.CalcHitInfo(PuntoCursore)
         If hi.InButton Then
             r = hi.ButtonInfo.Bounds
             ResettaPopMenu()
@@ -572,7 +566,7 @@ Public Class FMain
             FlyoutPanel1.LookAndFeel.SkinName = "Sharp Plus"
             AccordionControl1.LookAndFeel.SkinName = "Sharp Plus"
             ' Only general notices are marked read when the flyout opens. Catalog notices stay new
-            ' until their catalog is opened, when 796 deletes them.
+            ' until their catalog is opened, when IdCatalogoAttuale deletes them.
             NT.EseguiSQL("UPDATE notifiche SET nuova=0 WHERE documento=0", Errore)
             ContaNotifiche()
             FlyoutPanel1.ShowPopup()
@@ -587,7 +581,7 @@ Public Class FMain
 
     ''' <summary>
     ''' This highlights the chosen filter button and has every strip recompute its size for all
-    ''' catalogs. 1221 does the same for downloaded catalogs only.
+    ''' catalogs. NavButton13_ElementClick does the same for downloaded catalogs only.
     ''' </summary>
     Private Sub NavButton14_ElementClick(sender As Object, e As NavElementEventArgs) Handles NavButton14.ElementClick
         NavButton14.Appearance.BackColor = NT.ColorePulsanteCataloghi
@@ -670,9 +664,10 @@ Public Class FMain
                     Dim el As AccordionControlElement = gruppo.Elements.Add
                     el.Text = String.Format("{0}<br><size=9><color=gray>{1}", reg("titolo"), reg("testo"))
                     el.Style = ElementStyle.Item
-                    ' General notices (documento 0) are shown disabled and carry no Tag, so 1629
-                    ' ignores clicks on them. Catalog notices carry {document id, revision label},
-                    ' and 805 and 1633 read item 0.
+                    ' General notices (documento 0) are shown disabled and carry no Tag, so
+                    ' AccordionControl1_ElementClick ignores clicks on them. Catalog notices carry
+                    ' {document id, revision label}, and IdCatalogoAttuale and
+                    ' AccordionControl1_ElementClick read item 0.
                     If reg("documento") = 0 Then
                         el.Enabled = False
                         el.Tag = Nothing
@@ -695,15 +690,14 @@ Public Class FMain
                 Next
 
             Catch ex As Exception
-                Dim i As Integer = 1
             End Try
         End If
     End Sub
 
-    Delegate Sub callcontanitifiche()
+    Delegate Sub callcontanotifiche()
     Public Sub ContaNotifiche()
         If Me.InvokeRequired Then
-            Dim d As New callcontanitifiche(AddressOf ContaNotifiche)
+            Dim d As New callcontanotifiche(AddressOf ContaNotifiche)
             Me.Invoke(d)
         Else
 
@@ -812,7 +806,6 @@ Public Class FMain
 
                 End Select
             Catch ex As Exception
-                Dim i As Integer = 1
             End Try
         End If
 
@@ -892,7 +885,7 @@ Public Class FMain
             ' WebClient handles one request at a time. If the previous poll has not finished, this
             ' call throws and the empty Catch skips this round. The completion event comes back on
             ' the UI thread, because the timer ticks there.
-            w.DownloadDataAsync(New Uri(NT.LinkServer & "?action=notifiche&app=" & NT.IdProgramma & "&lang=" & NT.Lingua & "&timestamp=" & NT.TNotifiche))
+            w.DownloadDataAsync(New Uri(LinkWeb))
         Catch ex As Exception
 
         End Try
@@ -1022,7 +1015,7 @@ Public Class FMain
     Delegate Sub callvisualizzapop()
     Public Sub VisualizzaPOP()
         If Me.InvokeRequired Then
-            Dim d As New callcaricanotifiche(AddressOf VisualizzaPOP)
+            Dim d As New callvisualizzapop(AddressOf VisualizzaPOP)
             Me.Invoke(d)
         Else
             AlertControl1.Show(Me, NT.NomeProgramma, NT.TR("PRESENTNEWNOT"))
