@@ -1,5 +1,4 @@
 Imports System.IO
-Imports DevExpress.Pdf
 Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Linq
 Public Class CCatalogo
@@ -447,7 +446,7 @@ Public Class CCatalogo
 
 
                     pr += 1
-                    insert = "INSERT INTO pagine(idserver,npagina,testi,linkimmagine,preferita) VALUES(" & CInt(jsonData("documento")("id")) & "," & pr.ToString & ",'" & NT.CONVAP(CStr(obj("testo").ToString)) & "','" & NT.CONVAP(CStr(obj("thumb").ToString)) & "',0)"
+                    insert = "INSERT INTO pagine(idserver,npagina,testi,linkimmagine,preferita) VALUES(" & CInt(jsonData("documento")("id")) & "," & pr.ToString & ",'" & NT.CONVAP(obj("testo").ToString) & "','" & NT.CONVAP(obj("thumb").ToString) & "',0)"
                     If NT.EseguiSQL(insert, Errore) = False Then
 
                     Else

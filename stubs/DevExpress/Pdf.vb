@@ -5,11 +5,6 @@
 
 Imports DevExpress.StandIn
 
-Namespace DevExpress.Pdf
-    Public Class PdfPrinterSettings
-    End Class
-End Namespace
-
 Namespace DevExpress.XtraPdfViewer
     Public Enum PdfZoomMode
         Custom
