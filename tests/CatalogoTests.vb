@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>Jobs 4 and 5: download a catalogue from a tile, extract its pages, open it in the viewer.</summary>
+''' <summary>Download a catalogue from a tile, extract its pages, open it in the viewer.</summary>
 Public Class CatalogoTests
     Private Const Privato As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
