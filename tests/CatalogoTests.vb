@@ -53,15 +53,19 @@ Public Class CatalogoTests
               End Sub)
     End Sub
 
-    ''' <summary>The text of the message box the program shows, which is then closed.</summary>
+    ''' <summary>The text of the message box the program shows, which is then closed: once it is shown, and
+    ''' again until it is gone, as a close that comes before the box is modal is lost.</summary>
     Private Shared Function Messaggio() As String
         Dim m As Form = Nothing
         Attendi(Function()
-                    m = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name.Contains("MessageBox"))
+                    m = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name.Contains("MessageBox") AndAlso f.Visible)
                     Return m IsNot Nothing
                 End Function, 30)
         Messaggio = m.GetType().GetField("msgbox_text", Privato).GetValue(m)
-        m.BeginInvoke(Sub() m.Close())
+        Attendi(Function()
+                    If m.Visible AndAlso m.IsHandleCreated Then m.BeginInvoke(Sub() m.Close())
+                    Return Not m.Visible
+                End Function, 30)
     End Function
 
     <Fact>

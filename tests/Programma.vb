@@ -45,16 +45,9 @@ Public Module Programma
                                               MMain.FM.ElencoStriscie.All(Function(s) s.Visible)), 60)
     End Sub
 
-    ''' <summary>Closes the main window; a close that comes while a message box is still modal is lost, so it is asked again until the program ends.</summary>
     Public Sub Chiudi()
-        Dim finestra As FMain = MMain.FM
-        For tentativo As Integer = 1 To 30
-            Try
-                If finestra IsNot Nothing AndAlso finestra.IsHandleCreated Then finestra.BeginInvoke(Sub() finestra.Close())
-            Catch ex As InvalidOperationException
-            End Try
-            If Filo.Join(1000) Then Exit For
-        Next
+        If MMain.FM IsNot Nothing Then MMain.FM.BeginInvoke(Sub() MMain.FM.Close())
+        Filo.Join(30000)
         MMain.FM = Nothing
     End Sub
 
